@@ -603,7 +603,7 @@ namespace MidaRo
                                         if (PointD.Length(B.Points[B.Points.Length - 1], A.Points[A.Points.Length - 1]) < WeldPrecision)
                                         {
                                         Array.Reverse(B.Points);
-                                        Objects[I].Points = A.Points = Combine(B.Points, A.Points);
+                                        Objects[I].Points = A.Points = Combine(A.Points, B.Points);
                                         Objects[J] = null;
                                         }
                                     }
@@ -1224,6 +1224,7 @@ namespace MidaRo
             Objects.Add(O);
             Vertex0 = false;
             PolyLine = false;
+            VertexS = P;
             return D;
             }
         private Data LINE()
