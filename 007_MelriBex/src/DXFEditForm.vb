@@ -1,4 +1,3 @@
-Imports MelriBex.MainModule.Status
 Partial Public Class DXFEditForm
     Private WithEvents DXF As New RadDXF.DXFReader
     Private NormalPen As New Pen(Color.White, 0.001!)
@@ -26,7 +25,7 @@ Partial Public Class DXFEditForm
     ''' This also runs on Cancel, so the fields are saved however the dialog closes.
     ''' </summary>
     Private Sub DXFForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If ZEnabled Then
+        If Status.ZEnabled Then
             Setting.SetValue("DXFZUp", Val(ZUpT.Text))
             Setting.SetValue("DXFZDown", Val(ZDownT.Text))
         End If
@@ -45,12 +44,12 @@ Partial Public Class DXFEditForm
 
     Private Sub CPasswordForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Text = My.Application.Info.Title
-        ZUpT.Enabled = ZEnabled
-        ZDownT.Enabled = ZEnabled
-        ZUpL.Enabled = ZEnabled
-        ZDownL.Enabled = ZEnabled
-        ZUpT.Text = IIf(ZEnabled, Setting.GetValue("DXFZUp", 0!), 0)
-        ZDownT.Text = IIf(ZEnabled, Setting.GetValue("DXFZDown", 0!), 0)
+        ZUpT.Enabled = Status.ZEnabled
+        ZDownT.Enabled = Status.ZEnabled
+        ZUpL.Enabled = Status.ZEnabled
+        ZDownL.Enabled = Status.ZEnabled
+        ZUpT.Text = IIf(Status.ZEnabled, Setting.GetValue("DXFZUp", 0!), 0)
+        ZDownT.Text = IIf(Status.ZEnabled, Setting.GetValue("DXFZDown", 0!), 0)
         Feed.Text = Setting.GetValue("DXFFeed", 10!)
         ' The default is 3. Values of 4 or more select SP4, and negative values leave every button
         ' unchecked.
@@ -95,8 +94,8 @@ Partial Public Class DXFEditForm
         Next
         ' Both heights are entered as positive numbers, and the down height is negated for output.
         ' With Z disabled, both are 0 and no Z moves are written.
-        Dim ZUp As Single = IIf(ZEnabled, Val(ZUpT.Text), 0)
-        Dim ZDown As Single = IIf(ZEnabled, -Val(ZDownT.Text), 0)
+        Dim ZUp As Single = IIf(Status.ZEnabled, Val(ZUpT.Text), 0)
+        Dim ZDown As Single = IIf(Status.ZEnabled, -Val(ZDownT.Text), 0)
         AddTS("G90")
         AddTS("G49")
         Dim V As Single = Val(Feed.Text)
@@ -106,7 +105,7 @@ Partial Public Class DXFEditForm
             AddTS("F" & V * 60)
             MainForm.WorkVelocity = V
         End If
-        If ZTangent Then
+        If Status.ZTangent Then
             ' Tangential mode puts the knife angle, in degrees, in the Z word. CPA is the running
             ' angle and Cos0/Sin0 the previous unit direction, starting along +X.
             Dim ZLim As Single = MainForm.RPC.XYZStopAngle
@@ -114,7 +113,7 @@ Partial Public Class DXFEditForm
             Dim Cos0 As Single = 1
             Dim Sin0 As Single = 0
             If NewIn(0) <> New PointF(0, 0) Then AddG(0, NewIn(0).X, NewIn(0).Y)
-            If CNCType = CNCTypeFlag.Cutter Then AddTS("M4")
+            If Status.CNCType = CNCTypeFlag.Cutter Then AddTS("M4")
             Dim First As Boolean = True
             For i = 1 To NewIn.GetUpperBound(0)
                 Dim PM, P As PointF
@@ -139,9 +138,9 @@ Partial Public Class DXFEditForm
                         ' If the running angle has passed ZLength, every Z written since the
                         ' previous stage's rapid is shifted by one ZLength. This is done only when
                         ' that brings the previous stage's angle back within range.
-                        If Math.Abs(CPA) > ZLength Then
-                            Dim ZAdd As Single = -ZLength * Math.Sign(LA0)
-                            If Math.Abs(LA0 + ZAdd) <= ZLength Then
+                        If Math.Abs(CPA) > Status.ZLength Then
+                            Dim ZAdd As Single = -Status.ZLength * Math.Sign(LA0)
+                            If Math.Abs(LA0 + ZAdd) <= Status.ZLength Then
                                 My.Application.DoEvents()
                                 For J As Integer = LIndex To MainForm.TSCount
                                     Dim TS As String = MainForm.TS(J)
@@ -154,10 +153,10 @@ Partial Public Class DXFEditForm
                             End If
                             ' VB Mod keeps the sign of the dividend, so 400 Mod 360 is 40 and -400
                             ' Mod 360 is -40.
-                            CPA = CPA Mod ZLength
+                            CPA = CPA Mod Status.ZLength
                         End If
                         LA0 = CPA
-                        If CNCType = CNCTypeFlag.Cutter Then
+                        If Status.CNCType = CNCTypeFlag.Cutter Then
                             If i > 1 Then AddTS("M3")
                             If CPA0 <> 0 Then AddG(0, P.X, P.Y, CPA) Else AddG(0, P.X, P.Y)
                             ' Saves the index of this rapid line so the next wrap can rewrite Z
@@ -172,7 +171,7 @@ Partial Public Class DXFEditForm
                         ' A turn sharper than XYZStopAngle rotates the knife in place with a bare
                         ' Z line, so the following cut is written without Z.
                         If Math.Abs(CPA0) > ZLim Then 'z tangencjalne
-                            CPA = CPA Mod ZLength
+                            CPA = CPA Mod Status.ZLength
                             AddTS("Z" & CPA)
                             CPA0 = 0
                         End If
@@ -185,13 +184,13 @@ Partial Public Class DXFEditForm
             ' the lift if no down height is set.
             If NewIn(0) = New PointF(0, 0) Then
                 If ZUp <> 0 Or ZDown <> 0 Then
-                    If CNCType = CNCTypeFlag.Router Then AddTS("M3")
+                    If Status.CNCType = CNCTypeFlag.Router Then AddTS("M3")
                     If ZDown <> 0 Then AddTS("G1Z" & ZDown) Else AddTS("G1Z" & ZUp)
                 End If
             Else
-                DXFMove(ZUp, New PointF(0, 0), NewIn(0), ZDown, IIf(CNCType = CNCTypeFlag.Router, True, False))
+                DXFMove(ZUp, New PointF(0, 0), NewIn(0), ZDown, IIf(Status.CNCType = CNCTypeFlag.Router, True, False))
             End If
-            If CNCType = CNCTypeFlag.Cutter Then AddTS("M4")
+            If Status.CNCType = CNCTypeFlag.Cutter Then AddTS("M4")
             Dim First As Boolean = True
             For i = 1 To NewIn.GetUpperBound(0)
                 Dim PM, P As PointF
@@ -199,7 +198,7 @@ Partial Public Class DXFEditForm
                 P = NewIn(i)
                 If PM <> P Then
                     If Checks(i) Then
-                        If CNCType = CNCTypeFlag.Cutter Then
+                        If Status.CNCType = CNCTypeFlag.Cutter Then
                             If i > 1 Then AddTS("M3")
                             DXFMove(ZUp, PM, P, ZDown)
                             First = True
@@ -216,7 +215,7 @@ Partial Public Class DXFEditForm
         End If
         ' The last spindle command matches the tool type. A cutter ends with M3 and a router with
         ' M5.
-        Select Case CNCType
+        Select Case Status.CNCType
             Case CNCTypeFlag.Router : AddTS("M5")
             Case CNCTypeFlag.Cutter : AddTS("M3")
         End Select
@@ -286,6 +285,49 @@ Partial Public Class DXFEditForm
         ObjectsList.Focus()
         MainForm.Report.Add("""" & My.Computer.FileSystem.GetName(DXF.FileName) & """ opened", True)
         StreamTimer.Enabled = True
+    End Sub
+
+    ''' <summary>
+    ''' Sets the stages (Objects) from the file's outlines, moved so the chosen start corner of the
+    ''' checked stages is at 0,0 unless Absolute keeps the drawing's own coordinates, then fits them
+    ''' into the preview at zoom 1.
+    ''' </summary>
+    Private Sub SetOS()
+        If Not Ready Then Exit Sub
+        MinX = Single.MaxValue : MinY = Single.MaxValue : MaxX = Single.MinValue : MaxY = Single.MinValue
+        For i As Integer = 0 To DXF.Objects.Count - 1
+            If Not OChecked(i) Then Continue For
+            For Each P As PointF In DXF.Objects(i)
+                MinX = Math.Min(MinX, P.X) : MaxX = Math.Max(MaxX, P.X)
+                MinY = Math.Min(MinY, P.Y) : MaxY = Math.Max(MaxY, P.Y)
+            Next
+        Next
+        If MinX > MaxX Then MinX = 0 : MaxX = 0 : MinY = 0 : MaxY = 0
+        Dim Origin As PointF
+        If Not Absolute.Checked Then
+            Select Case SP
+                Case 0 : Origin = New PointF(MinX, MaxY)
+                Case 1 : Origin = New PointF(MaxX, MaxY)
+                Case 2 : Origin = New PointF((MinX + MaxX) / 2, (MinY + MaxY) / 2)
+                Case 3 : Origin = New PointF(MinX, MinY)
+                Case Else : Origin = New PointF(MaxX, MinY)
+            End Select
+        End If
+        For i As Integer = 0 To DXF.Objects.Count - 1
+            Dim V() As PointF = CType(DXF.Objects(i), PointF()).Clone
+            For j As Integer = 0 To V.Length - 1
+                V(j) = New PointF(V(j).X - Origin.X, V(j).Y - Origin.Y)
+            Next
+            Objects(i) = V
+        Next
+        MinX -= Origin.X : MaxX -= Origin.X : MinY -= Origin.Y : MaxY -= Origin.Y
+        ' A margin of 20 pixels; the origin marker is kept in the fit.
+        Dim W As Single = Math.Max(MaxX, 0) - Math.Min(MinX, 0), H As Single = Math.Max(MaxY, 0) - Math.Min(MinY, 0)
+        ViewScale = Math.Min((PreView.Width - 40) / Math.Max(W, 0.001!), (PreView.Height - 40) / Math.Max(H, 0.001!))
+        Zoom = 1
+        ViewOriginX = (PreView.Width - (Math.Max(MaxX, 0) + Math.Min(MinX, 0)) * ViewScale) / 2
+        ViewOriginY = (PreView.Height + (Math.Max(MaxY, 0) + Math.Min(MinY, 0)) * ViewScale) / 2
+        PreView.Refresh()
     End Sub
 
     Private Sub SetScale(ByVal Factor As Integer, ByVal P As Point)

@@ -4,10 +4,10 @@ Imports ElveTro
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
-    Public WithEvents RPC As ElveTro.Driver
+    Public WithEvents RPC As New ElveTro.Driver
 
-    Private WithEvents Transform As ElveTro.PathTransformer
-    Public WithEvents ToolChanger As ToolChangerForm
+    Private WithEvents Transform As New ElveTro.PathTransformer
+    Public WithEvents ToolChanger As ToolChangerForm = My.Forms.ToolChangerForm
 
 #Region "Event Handlers"
 
@@ -25,6 +25,7 @@ Partial Public Class MainForm
         SleepActionCount = 0
         Array.Clear(SleepActionArray, 0, 255)
         SleepAction = Nothing
+        Work = False
         RPC.Clear()
         RPC.MainPath.Clear()
         MainGCodeList.Clear()
@@ -178,7 +179,7 @@ Partial Public Class MainForm
                 ' end of file.
                 SleepAction.Delay = GCode.P
                 SleepAction.Active = True
-            Case OblaFen.GCodeReader.Group00Codes.M65
+            Case OblaFen.GCodeReader.Group00Codes.G65
         End Select
     End Sub
 
@@ -356,7 +357,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub GCode_ProgressChanged(ByVal Value As Integer) Handles GCode.ProgressChanged
+    Private Sub GCode_ProgressChanged(ByVal Value As Integer) Handles GCode.ProgressChanged, Transform.ProgressChanged
         Report.Progress(Value)
     End Sub
 
@@ -364,7 +365,7 @@ Partial Public Class MainForm
         RPC.MainPath.SetText(Text, Known)
     End Sub
 
-    Private Sub MainForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub MainForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Asks before closing when motion may be active and any axis is away from zero.
         Dim AskForStoping As Boolean = Not (RPC.RunXYZEnabled(Driver.RunDirectionFlags.Forward) And Not RPC.RunXYZEnabled(Driver.RunDirectionFlags.Backward))
         AskForStoping = AskForStoping Or Not RPC.XStatus = 0

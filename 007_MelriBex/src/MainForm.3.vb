@@ -5,12 +5,12 @@ Imports System.Threading
 Partial Public Class MainForm
 	Inherits System.Windows.Forms.Form
 
-	Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub MainForm_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
 		Dim FileName As String
 
 		Brineto.SetValue("StartupPath", Application.StartupPath)
 		Brineto.SetValue("ExecutablePath", Application.ExecutablePath)
-		FileName = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData & "\Block.inf"
+		FileName = My.Computer.FileSystem.SpecialDirectories.CurrentUserApplicationData & "\Block.inf"
 		If My.Computer.FileSystem.FileExists(FileName) Then
 			Dim BlockInfFile As System.IO.StreamReader
 			BlockInfFile = New System.IO.StreamReader(FileName)
@@ -242,7 +242,7 @@ Partial Public Class MainForm
 			' blocks while bit 0 of the previous block's status is set. Blocks with any zero start
 			' coordinate are passed over, and the last accepted block's offset is added to the
 			' jump below.
-			Find=RPC.MainPath.PoiterStatus = ElveTro.Path.PoiterStatusFlags.None AndAlso CBool(Setting.GetValue("FirstWorkPosition", False))
+			Find=RPC.MainPath.PoiterStatus = ElveTro.Path.PoiterStatusFlags.BeginOfPath AndAlso CBool(Setting.GetValue("FirstWorkPosition", False))
 			If Find Then
 				For I As Integer = 2 To RPC.XYZBlockCount
 					If RPC.MainPath.GetX0(I) <> 0 And RPC.MainPath.GetY0(I) <> 0 And RPC.MainPath.GetZ0(I) <> 0 Then

@@ -55,7 +55,7 @@ Partial Public Class MainForm
                 NavigatorSignal.SwitchOn = False
 
                 Status.Run = OperationStatus.RunOperation.None
-                Status.GCode = OperationStatus.GCodePoiter.End_
+                Status.GCode = OperationStatus.GCodePoiter.[End]
 
                 Report.Add("Finished", True)
                 Report.Progress(100)
@@ -162,6 +162,7 @@ Partial Public Class MainForm
                                 RPC.TimerEnabled = False
 
                                 Report.Add("Tool Changing Finished", True)
+                                ToolChanger.CurrentTool = ToolChanger.NewTool
 
                                 SubAction = SubActionFlag.None
 
@@ -237,7 +238,7 @@ Partial Public Class MainForm
     Private Sub SaveInterfaceSetting()
         ' A nonzero length counts as True, so the folder is stored only after a file has been
         ' chosen.
-        If OFDialog.FileName.Length Then Brineto.SetValue("OFDialogPath", Path.GetDirectoryName(OFDialog.FileName))
+        If OFDialog.FileName.Length Then Brineto.SetValue("OFDialogPath", System.IO.Path.GetDirectoryName(OFDialog.FileName))
 
         Setting.SetValue("CNCScrollValue", CNCScroll.Value)
         Setting.SetValue("CNCCutterPre", Status.CutterPreValue)

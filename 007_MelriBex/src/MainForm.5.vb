@@ -190,7 +190,7 @@ Partial Public Class MainForm
                 JogRRX = Data
                 RefreshGReference()
             ElseIf Status.JogReplaceZero Then
-                RPC.Y = JogRRY
+                RPC.X = JogRRX
                 MainPathViewer.Refresh()
             End If
         End If

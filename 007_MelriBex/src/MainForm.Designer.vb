@@ -188,18 +188,18 @@ Partial Class MainForm
     Friend LastY As Single
     Friend LastZ As Single
     Private PauseGoUp As Single
-    Private SleepActionArray As MainForm.SleepActionStructure()
+    Private SleepActionArray(255) As MainForm.SleepActionStructure
     Private SleepAction As MainForm.SleepActionStructure
     Private SleepActionCount As Integer
     Private CurrentTool As Integer
-    Private HotKeyDown As Integer()
+    Private HotKeyDown(100) As Integer
     Private OriginalFeed As String
-    Friend WithEvents GCode As OblaFen.GCodeReader
+    Friend WithEvents GCode As New OblaFen.GCodeReader
     Public TS As String()
     Public TSCount As Integer
     Public TSG As Integer
-    Private OnColor As Color
-    Private OffColor As Color
+    Private OnColor As Color = Color.LightGreen
+    Private OffColor As Color = SystemColors.Control
     Private CNCTypeValue As MainModule.CNCTypeFlag
     Private HomeVelocity As Single
     Private HomeOrder As String
@@ -232,14 +232,14 @@ Partial Class MainForm
     Private ZoomType As String
     Private BlockFile As System.IO.StreamWriter
     Private LastBlock As Integer
-    Private FeedPreText As String
+    Private FeedPreText As String = "F(mm/s) "
     Friend GReferenceX As Single
     Friend GReferenceY As Single
     Friend GReferenceZ As Single
     Friend SpindleWasOff As Boolean
-    Public ToolsArray As Integer()
+    Public ToolsArray(MainModule.MaxToolNumber) As Integer
     Public FirstTool As Integer
-    Private SheetPoint As PointF()
+    Private SheetPoint(2) As PointF
     Private SheetPCount As Integer
     Private JogRRX As Single
     Private JogRRY As Single
@@ -250,5 +250,5 @@ Partial Class MainForm
     Private DeltaTool As Integer
     Private ToolRS As Boolean
     Private M4Timer As Boolean
-    Private ShowMainPosition As Boolean
+    Private ShowMainPosition As Boolean = True
 End Class
