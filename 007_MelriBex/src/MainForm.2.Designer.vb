@@ -1333,7 +1333,6 @@ Partial Class MainForm
         Me.CMSHelpQuick.Name = "CMSHelpQuick"
         Me.CMSHelpQuick.Size = New System.Drawing.Size(226, 38)
         Me.CMSHelpQuick.Text = "Quick Help"
-        Me.CMSHelpQuick.Visible = False
         '
         'CNCGroup
         '

@@ -202,7 +202,8 @@ Partial Public Class MainForm
             JogContinuous = True
         End If
         SetBorder()
-        If Status.Online AndAlso CheckPALE() Then CheckControlsEnabled(Me)
+        SetFocus()
+        If Status.Online Then CheckPALE()
         CheckControlsEnabled(Me)
     End Sub
 
@@ -501,6 +502,9 @@ Partial Public Class MainForm
                         Case "Z" : RPC.StopZ(False)
                     End Select
                 End If
+            Case "_ZDetectorS"
+                ' The tool touched the detector while sensing.
+                If Pressed AndAlso Status.ZDetecting AndAlso RPC.ZDetectorEnabled Then RPC.StopZ(False)
             Case "_Out1", "_Out2", "_Out3", "_Out4", "_Out5", "_Out6", "_Out7", "_Out8"
                 Dim Pin As Integer = Power2(Val(Name.Substring(4)))
                 RPC.OutPortPins(IIf(Pressed, 0, Pin), IIf(Pressed, Pin, 0))
