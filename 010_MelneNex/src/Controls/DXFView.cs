@@ -1,7 +1,7 @@
 using System;
 using System.Drawing;
 using System.Windows.Forms;
-using MidaRo.Interpreter;
+using static MidaRo.Interpreter;
 
 namespace MelneNex.Controls
 {
@@ -436,7 +436,7 @@ namespace MelneNex.Controls
                 foreach (Parts P in value)
                 {
                     PointD[] Q = P.BasePoints;
-                    for (I = 0; I < Q.Length; I++) Q[I] += XY;
+                    for (I = 0; I < Q.Length; I++) P.DrawPoints[I] = (Q[I] -= XY).ToPointF();
                 }
 
                 // Border is the extent of all points. Transform(1) fits it, and mirroring and

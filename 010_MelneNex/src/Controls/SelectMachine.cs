@@ -16,6 +16,7 @@ namespace MelneNex.Controls
 
         private Dictionary<string, RegistryKey> Machines = new Dictionary<string, RegistryKey>();
         private RegistryKey BaseRegister = null;
+        private bool SingleMachine = false;
 
         public SelectMachine(RegistryKey BaseRegister)
         {
@@ -44,6 +45,7 @@ namespace MelneNex.Controls
                 else if (ActiveMachines == 1)
                 {
                     Machine = rkKey2;
+                    SingleMachine = true;
                     // Name is the full key path; only its last segment is kept, and Text falls
                     // back to it.
                     int iIndex = Machine.Name.LastIndexOf("\\");
@@ -149,6 +151,9 @@ namespace MelneNex.Controls
 
         private void SelectMachine_Load(object sender, EventArgs e)
         {
+            // The only enabled machine is chosen without showing the list.
+            if (SingleMachine)
+                DialogResult = System.Windows.Forms.DialogResult.OK;
             if (Opacity == 0)
                 Close();
             Text = Translate(Text);
