@@ -280,6 +280,21 @@ Public Class GCodeList
 
 #End If
 
+    ''' <summary>
+    ''' Rows are one font line high. The box fills the control less the borders, and shows rows
+    ''' 0..ListRows, each with its focus rectangle TR and text point TP.
+    ''' </summary>
+    Private Sub SetHeight()
+        TextH = Font.Height
+        PB.Height = Math.Max(ClientSize.Height - 2 * Border, TextH)
+        ListRows = Math.Min(Math.Max(PB.Height \ TextH - 1, 0), 256)
+        For I As Integer = 0 To ListRows
+            TR(I) = New Rectangle(0, I * TextH, PB.Width, TextH)
+            TP(I) = New Point(0, I * TextH)
+        Next
+        PB.Invalidate()
+    End Sub
+
     Private Sub GCodeList_ForeColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ForeColorChanged
         NormalColor = New Pen(ForeColor, 0).Brush
         SetColor()

@@ -762,22 +762,43 @@ Public Class PathViewer
         End If
     End Sub
 
-    Public ReadOnly Property PointerImage() As Image
+    ''' <summary>
+    ''' The marker is drawn with its centre on the point.
+    ''' </summary>
+    Public Property PointerImage() As Image
         Get
             Return PImage
         End Get
+        Set(ByVal value As Image)
+            PImage = value
+            PPoint = New Point(value.Width \ 2, value.Height \ 2)
+        End Set
     End Property
 
-    Public ReadOnly Property HomeImage() As Image
+    ''' <summary>
+    ''' The marker is drawn with its centre on the point.
+    ''' </summary>
+    Public Property HomeImage() As Image
         Get
             Return HImage
         End Get
+        Set(ByVal value As Image)
+            HImage = value
+            HPoint = New Point(value.Width \ 2, value.Height \ 2)
+        End Set
     End Property
 
-    Public ReadOnly Property ReferenceImage() As Image
+    ''' <summary>
+    ''' The marker is drawn with its centre on the point.
+    ''' </summary>
+    Public Property ReferenceImage() As Image
         Get
             Return RImage
         End Get
+        Set(ByVal value As Image)
+            RImage = value
+            RPoint = New Point(value.Width \ 2, value.Height \ 2)
+        End Set
     End Property
 
     Public Sub New()
