@@ -158,7 +158,10 @@ Public Class Path
             ' A full turn: the end point equals the start point, so the closing move returns to
             ' XO, YO.
             Grph.Reset() : Angle2 = IIf(Rotation = Driver.RotationFlags.CW, -360, 360)
-            Grph.AddArc((I - R) * IMainStep, (J - R) * IMainStep, 2 * R * IMainStep, 2 * R * IMainStep, Angle1 * CSng(180 / Math.PI), Angle2)
+            ' Added as two half turns: a whole-turn arc is drawn from angle 0 whatever its start
+            ' under libgdiplus.
+            Grph.AddArc((I - R) * IMainStep, (J - R) * IMainStep, 2 * R * IMainStep, 2 * R * IMainStep, Angle1 * CSng(180 / Math.PI), Angle2 / 2)
+            Grph.AddArc((I - R) * IMainStep, (J - R) * IMainStep, 2 * R * IMainStep, 2 * R * IMainStep, Angle1 * CSng(180 / Math.PI) + Angle2 / 2, Angle2 / 2)
             Grph.Flatten()
             Dim Points() As PointF = Grph.PathData.Points
             Dim XO As Single = XValue, YO As Single = YValue
