@@ -277,14 +277,15 @@ Public Class Driver
     End Sub
 
     ''' <summary>
-    ''' Immediate stops at once; otherwise the controller ends the chunk it runs. The controller
-    ''' answers with SE_Stop, and the path is taken back to the last reported position.
+    ''' Immediate (the word after P_StopXYZ) stops at once; otherwise the controller ends the
+    ''' chunk it runs. It answers with SE_Stop, and the path goes back to the last reported
+    ''' position.
     ''' </summary>
     Public Sub StopXYZ(ByVal Immediate As Boolean)
         SyncLock RunLock
             If XYZStatusValue = 0 Then Exit Sub
             XYZStatusValue = SE_Stopping
-            Send(P_StopXYZ Or -CInt(Immediate))
+            Send(P_StopXYZ, -CInt(Immediate))
         End SyncLock
     End Sub
 
@@ -545,7 +546,7 @@ Public Class Driver
     Private Sub StopAxis(ByRef Status As Integer, ByVal Code As Integer, ByVal Immediate As Boolean)
         If Status = 0 Then Exit Sub
         Status = SE_Stopping
-        Send(Code Or -CInt(Immediate))
+        Send(Code, -CInt(Immediate))
     End Sub
 
     Public ReadOnly Property XStatus() As Integer

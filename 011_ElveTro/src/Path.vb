@@ -414,7 +414,8 @@ Public Class Path
         Dim MaxCount As Integer = FFollower + 1024
         Do
             TI = FFollower And 1023
-            If FLength < FData(TI) Then Exit Do
+            ' Only chunks that were sent can be used up.
+            If FLength < FData(TI) OrElse FFollower = FHeader Then Exit Do
             FLength -= FData(TI) : FFollower += 1
             ' Using up more than 1024 entries means the ring has wrapped. Length 1 is returned as
             ' the signal, with no position.
