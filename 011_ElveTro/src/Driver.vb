@@ -261,12 +261,12 @@ Public Class Driver
 
     ''' <summary>
     ''' Runs the active path from its pointer to its end or next Sleep mark. A run resumed at a
-    ''' Sleep mark passes it (Slept).
+    ''' Sleep mark passes it (Slept), and at the path's end it just reports the end.
     ''' </summary>
     Public Sub RunXYZ(ByVal RunDirection As RunDirectionFlags)
         SyncLock RunLock
             If RunDirection = RunDirectionFlags.Spindle Then RunDirection = XYZRunDirectionValue
-            If Not RunXYZEnabled(RunDirection) Then Exit Sub
+            If Not RunXYZEnabled(RunDirection) AndAlso Not (ConnectedValue AndAlso XYZStatusValue = 0 AndAlso ActivePathValue.Slept <> 0) Then Exit Sub
             ActivePathValue.EndOfPath()
             XYZRunDirectionValue = RunDirection
             SendDone = False : SleepIndex = 0

@@ -103,6 +103,7 @@ Public Class DriverTests
         P.AddBlock() : P.LineXYZ(0, 20, -1, False)
         P.Sleep(7)
         P.AddBlock() : P.LineXYZ(-5, 0, 0, False)
+        P.Sleep(9)
         P.EndOfPath()
         Return P
     End Function
@@ -122,11 +123,15 @@ Public Class DriverTests
         Assert.True(Wait(Function() Log.Contains("Sleep 7")))
         Assert.Equal(New Single() {5, 25, -1}, {D.X, D.Y, D.Z})
         D.RunXYZ(Driver.RunDirectionFlags.Spindle)
+        Assert.True(Wait(Function() Log.Contains("Sleep 9")))
+        D.RunXYZ(Driver.RunDirectionFlags.Spindle)
         Assert.True(Wait(Function() Log.Contains("DoneAndHome 0")))
-        Assert.Equal({"Block 2", "Pause 0", "Sleep 7", "Block 3", "DoneAndHome 0"}, Runs())
+        Assert.Equal({"Block 2", "Pause 0", "Sleep 7", "Block 3", "Sleep 9", "DoneAndHome 0"}, Runs())
         Assert.Equal(New Single() {0, 25, -1}, {D.X, D.Y, D.Z})
         Assert.False(D.RunXYZEnabled(Driver.RunDirectionFlags.Forward))
         ' Backward it runs home again, and a path other than the main one reports Complete.
+        D.RunXYZ(Driver.RunDirectionFlags.Backward)
+        Assert.True(Wait(Function() Runs().Count(Function(L) L = "Sleep 9") = 2))
         D.RunXYZ(Driver.RunDirectionFlags.Backward)
         Assert.True(Wait(Function() Runs().Count(Function(L) L = "Sleep 7") = 2))
         D.RunXYZ(Driver.RunDirectionFlags.Backward)
