@@ -7,6 +7,7 @@ Public Class Driver
     Public Sub New()
         Parent.Show()
         Parent.Hide()
+        ThreadStopped = False
         ThreadLoop.Priority = Threading.ThreadPriority.AboveNormal
         ThreadLoop.Start()
     End Sub
@@ -207,6 +208,8 @@ Public Class Driver
                     End If
                 End If
             Else
+                ' Keys of groups outside GroupFilter are dropped.
+                If (GroupArray(Data >> 6) And GroupValue) = 0 Then Exit Sub
                 KeyStatusValue = KeyStatuses.KeyDown
                 ' The top two bits pick the group through GroupArray, so 0 maps to no group; e.g.
                 ' 133 gives 133 >> 6 = 2, which is group B, and 133 And 63 = 5, which is Jog_XN.
