@@ -25,6 +25,9 @@ Public Class MainForm
   Private LineTraverse As Boolean
   Private LastKX, LastKY, LastKZ As Single
   Private LastTraverse As Boolean
+  ' JumpTo's held-back G1 end point, and the last values WriteLine wrote; each save resets them.
+  Private LineHeld As Boolean
+  Private WX, WY, WZ As Single
   Private ZUpValue As Single
   Private Corner As Integer
   Private DrawStatus As DrawFlag
@@ -443,7 +446,6 @@ Public Class MainForm
           ' reached. No path is built in this mode.
           FirstX = I - XCorner
           FirstY = DesignH - J - YCorner
-          Exit Sub
       End Select
       N += 1
     Else
@@ -644,6 +646,11 @@ Public Class MainForm
       LastKX = 0
       LastKY = 0
       LastKZ = 0
+      LineHeld = False
+      LastTraverse = False
+      WX = 0
+      WY = 0
+      WZ = 0
       ZUpValue = Val(ZUp.Text)
       ' Depth per unit of width for a V tool is 0.5 / tan(half angle). A 90° tool gives 0.5, so a
       ' 1 mm dot is cut 0.5 mm deep.
@@ -773,10 +780,7 @@ Public Class MainForm
 
   Private Sub JumpTo(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, _
                      ByVal Traverse As Boolean)
-    ' These statics hide the fields of the same names. LastTraverse here means a G1 end point is
-    ' still held back at LX, LY, LZ.
-    Static LastTraverse As Boolean
-    Static LastKX, LastKY, LastKZ As Single
+    ' LineHeld means a G1 end point is still held back at LX, LY, LZ.
     Dim DX As Single = X - LX
     Dim DY As Single = Y - LY
     Dim DZ As Single = Z - LZ
@@ -790,9 +794,9 @@ Public Class MainForm
         If R <> 0 Then
           Dim Sin As Single = DX / R
           Dim Cos As Single = DY / R
-          If LastTraverse Then
+          If LineHeld Then
             WriteLine(LX, LY, LZ, False)
-            LastTraverse = False
+            LineHeld = False
             LastKX = 0
             LastKY = 0
             LastKZ = 0
@@ -830,12 +834,12 @@ Public Class MainForm
         Dim KY As Single = Math.Round(DY / R, 3)
         Dim KZ As Single = Math.Round(DZ / R, 3)
         If KX <> LastKX OrElse KY <> LastKY OrElse KZ <> LastKZ Then
-          If LastTraverse Then WriteLine(LX, LY, LZ, False)
+          If LineHeld Then WriteLine(LX, LY, LZ, False)
           LastKX = KX
           LastKY = KY
           LastKZ = KZ
         End If
-        LastTraverse = True
+        LineHeld = True
       End If
       LX = X
       LY = Y
@@ -847,22 +851,19 @@ Public Class MainForm
 
   Private Sub WriteLine(ByVal X As Single, ByVal Y As Single, ByVal Z As Single, _
                         ByVal Traverse As Boolean)
-    ' These are the last written values, so only changed axes are emitted. The G0/G1 word is
+    ' WX, WY, WZ are the last written values, so only changed axes are emitted. The G0/G1 word is
     ' written only when the field LastTraverse changes.
-    Static LX As Single
-    Static LY As Single
-    Static LZ As Single
     Dim Line As String = ""
     ' Values are rounded before comparing, so changes under 0.0001 mm produce no output.
     X = Math.Round(X, 4)
-    If X <> LX Then Line &= "X" & X
-    LX = X
+    If X <> WX Then Line &= "X" & X
+    WX = X
     Y = Math.Round(Y, 4)
-    If Y <> LY Then Line &= "Y" & Y
-    LY = Y
+    If Y <> WY Then Line &= "Y" & Y
+    WY = Y
     Z = Math.Round(Z, 4)
-    If Z <> LZ Then Line &= "Z" & Z
-    LZ = Z
+    If Z <> WZ Then Line &= "Z" & Z
+    WZ = Z
     If Line.Length Then
       If Traverse = LastTraverse Then
         Code.WriteLine(Line)
