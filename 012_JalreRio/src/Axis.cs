@@ -414,7 +414,7 @@ namespace JalreRio {
             JogDisplace = 0;
             // Course limits clamp the target only for non-rotary axes with the limit option on;
             // otherwise the clamp is ±1e13.
-            if (!Rotary && (myDriver.myStatus.Control & Driver.Statuses.ControlOption.Limit) != 0) {
+            if (!Rotary && (myDriver.myStatus.Control & Driver.ControlStatus.Limit) != 0) {
                 if (loc > MaxCourse) loc = MaxCourse;
                 if (loc < MinCourse) loc = MinCourse;
             } else {

@@ -916,7 +916,7 @@ namespace JalreRio
                 Traverse = minVelocity;
             if (this != myDriver.MainPath)
                 return;
-            myDriver.myStatus.Control &= ~Driver.Controls.Constructed;
+            myDriver.myStatus.Control &= ~Driver.ControlStatus.Constructed;
         }
         public void Clear() {
             if (BlockCount == 0)
@@ -1199,7 +1199,7 @@ namespace JalreRio
             } else
                 endBlock.Location = finalBlock.Location;
             if (this == myDriver.MainPath && BlockCount > 0)
-                myDriver.myStatus.Control |= Driver.Controls.Constructed;
+                myDriver.myStatus.Control |= Driver.ControlStatus.Constructed;
             Reset();
         }
         public int EstimateTime { get; private set; }

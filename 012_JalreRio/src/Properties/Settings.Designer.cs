@@ -12,5 +12,17 @@ namespace JalreRio.Properties {
                 return defaultInstance;
             }
         }
+        
+        /// <summary>
+        ///   Address the LAN link listens on in place of the one the caller names; empty keeps the
+        ///   caller's.
+        /// </summary>
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("127.0.0.1")]
+        public string LANAddress {
+            get {
+                return ((string)(this["LANAddress"]));
+            }
+        }
     }
 }
