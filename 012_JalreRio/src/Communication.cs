@@ -89,8 +89,9 @@ public class LAN : Commuinication
             Listener.Listen(100);
 
             // Blocks until the instrument connects; only the first accepted connection is kept and
-            // the listening socket is dropped without being closed.
+            // the listening socket is closed, so the port can be opened again.
             mySocket = Listener.Accept();
+            Listener.Close();
             Listener = null;
 
             return true;

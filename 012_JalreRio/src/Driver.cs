@@ -207,7 +207,7 @@ namespace JalreRio {
             mySentEnabled = (AxisFlag)(-1);
             for (int p = 0; p < myOutPort.Length; p++) SetOutPort(p, myOutPort[p]);
             SetInternalPins();
-            myStatus.Control |= ControlStatus.Enabled;
+            myStatus.Control = (myStatus.Control & ~BoardFlags) | ((ControlStatus)myIBuffer[5] & BoardFlags) | ControlStatus.Enabled;
             Raise(delegate { if (OnlineChanged != null) OnlineChanged(true); });
             return true;
         }

@@ -1,0 +1,140 @@
+using System;
+using System.Threading;
+using JalreRio;
+using Xunit;
+
+// The board model (Simulator) keeps its registers in statics: one driver at a time.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+public class DriverTests
+{
+    static bool BoardStarted;
+
+    /// <summary>Opens a driver on the in-process board model, or over LAN to the board stand-in
+    /// (the code's 192.168.11.100 goes to 127.0.0.1 by the LANAddress setting).</summary>
+    static Driver Online(bool Lan)
+    {
+        if (Lan && !BoardStarted)
+        {
+            BoardStarted = true;
+            new Thread(() => Board.Run("127.0.0.1", () => false)) { IsBackground = true }.Start();
+        }
+        var D = new Driver();
+        var Up = new ManualResetEvent(false);
+        D.OnlineChanged += v => { if (v) Up.Set(); };
+        D.Open(Lan ? "192.168.11.100" : "", "Brineto Remote-Pro,Brineto Remote+", 3, 1, null, !Lan);
+        Assert.True(Up.WaitOne(10000));
+        Assert.NotEqual(0, (int)(D.Status.Control & Driver.ControlStatus.Enabled));
+        foreach (Axis A in D.Axes) A.Enabled = true;
+        return D;
+    }
+
+    static void Wait(Func<bool> Done)
+    {
+        for (int i = 0; i < 500 && !Done(); i++) Thread.Sleep(20);
+        Assert.True(Done());
+    }
+
+    [Theory]
+    [InlineData(false)]
+    [InlineData(true)]
+    public void JogToLengthAndStopWithBacklash(bool Lan)
+    {
+        Driver D = Online(Lan);
+        int Moves = 0;
+        var Stops = new System.Collections.Concurrent.ConcurrentQueue<bool>();
+        D.LocationChanged += L => Moves++;
+        D.AxisStoped += (A, M) => Stops.Enqueue(M);
+        D.Axes[1].Backlash = 0.05;
+        int P0 = Simulator.Controller.Pulse[1];
+
+        D.Jog(1, 2, 10);
+        Wait(() => Stops.Count == 1);
+        Assert.Equal(2, D.Axes[1].Location, 9);
+        Assert.Equal(200, Simulator.Controller.Pulse[1] - P0);
+        Assert.True(Moves > 5);
+
+        // A long jog ended by Stop ramps down and reports a manual stop; the reversal adds 5
+        // backlash pulses.
+        D.Jog(1, -1000, 10);
+        Thread.Sleep(300);
+        D.Stop(1);
+        Wait(() => Stops.Count == 2);
+        bool Manual;
+        Stops.TryDequeue(out Manual);
+        Assert.False(Manual);
+        Stops.TryDequeue(out Manual);
+        Assert.True(Manual);
+        double Back = D.Axes[1].Location;
+        Assert.InRange(Back, -2, 1.5);
+        Assert.Equal(Math.Round(Back / 0.01) - 5, Simulator.Controller.Pulse[1] - P0);
+        Assert.Equal(Driver.AxisFlag.None, D.Status.Jog);
+        D.Close();
+    }
+
+    [Fact]
+    public void PathRunsToItsEnd()
+    {
+        Driver D = Online(false);
+        ToolPath P = D.MainPath;
+        P.Feed = 20;
+        P.Traverse = 40;
+        P.Begin();
+        P.AddLine(new double[] { 1, 0, 0 }, true, "G0 X1");
+        P.AddLine(new double[] { 1, 1, 0.5 }, false, "G1 Y1 Z0.5");
+        P.AddArc(new double[] { 0, 2, 0.5 }, 1, 2, false, "G3 X0 Y2 I0 J1");
+        P.End();
+        Assert.NotEqual(0, (int)(D.Status.Control & Driver.ControlStatus.Constructed));
+        int[] P0 = (int[])Simulator.Controller.Pulse.Clone();
+
+        P.SetRun(Driver.PathDirections.Forward);
+        Wait(() => (D.Status.Control & Driver.ControlStatus.Working) != 0);
+        Wait(() => D.Status.Run == Driver.AxisFlag.None);
+        Assert.Equal(new double[] { 0, 2, 0.5 }, D.Location);
+        Assert.Equal(ToolPath.Statuses.End, P.Status);
+        Assert.Equal(new[] { 0, 200, 50 }, new[] { Simulator.Controller.Pulse[0] - P0[0], Simulator.Controller.Pulse[1] - P0[1], Simulator.Controller.Pulse[2] - P0[2] });
+        Assert.Equal(0, (int)(D.Status.Control & Driver.ControlStatus.Working));
+        D.Close();
+    }
+
+    [Fact]
+    public void OutputsAndRegistrationOnTheBoard()
+    {
+        var Offline = new Driver();
+        Assert.Null(Offline.ReadControllerMemory(Driver.MemoryType.ControllerFlash, 0));
+
+        Driver D = Online(true);
+        D.SetOutPort(0, (Driver.IOPin)0x80000005);
+        Wait(() => Simulator.Controller.OutPort == (Driver.IOPin)0x80000005);
+        Assert.Equal(1001u, D.Serial);
+        // The board knows no code: no axis, no memory access, no key kept.
+        Assert.Equal(0, D.Register("1234-5678-9012-3456"));
+        Assert.False(D.Register("1234-5678-9012-3456", -D.TagNumber - 1));
+        Assert.False(D.MemoryAccess);
+        Assert.Null(D.RegisterKey);
+        D.Close();
+    }
+
+    [Fact]
+    public void TimeLocksAgainstTheBoardClock()
+    {
+        Driver D = Online(true);
+        var T = new TimeLock(D);
+        Assert.Equal(DateTime.Now.Date, D.InternalClock.Date);
+        while (T.GetTimeLockKeys() != null) T.RemoveTimeLock(T.GetTimeLockKeys()[0]);
+        Assert.Equal(0, T.AddTimeLock("later", DateTime.Today.AddDays(30)));
+        Assert.False(T.TimeLockActivated());
+        // An earlier date sorts first; once the board clock has reached it, the lock holds.
+        Assert.Equal(0, T.AddTimeLock("reached", DateTime.Today.AddDays(-1)));
+        Assert.Equal(new[] { "reached", "later" }, T.GetTimeLockKeys());
+        Assert.True(T.TimeLockActivated());
+        Assert.Equal(0, D.Register());
+        Assert.Equal(0, T.RemoveTimeLock("reached"));
+        Assert.Equal(new[] { "later" }, T.GetTimeLockKeys());
+        Assert.False(T.TimeLockActivated());
+        // Clearing needs a code the board takes; it takes none.
+        Assert.False(T.ClearTimeLocks("1234-5678-9012-3456"));
+        Assert.True(T.TimeLockExist);
+        D.Close();
+    }
+}
