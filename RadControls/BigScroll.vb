@@ -94,6 +94,14 @@ Public Class BigScroll
         If e.Button = MouseButtons.Left Then SetFromY(e.Y)
     End Sub
 
+    ''' <summary>The arrow keys go to the scroll (and so to a form's key preview), not to focus moves.</summary>
+    Protected Overrides Function IsInputKey(ByVal keyData As Keys) As Boolean
+        Select Case keyData
+            Case Keys.Up, Keys.Down, Keys.Left, Keys.Right : Return True
+        End Select
+        Return MyBase.IsInputKey(keyData)
+    End Function
+
     Protected Overrides Sub OnMouseWheel(ByVal e As MouseEventArgs)
         MyBase.OnMouseWheel(e)
         Value += Math.Sign(e.Delta) * myLargeChange

@@ -9,6 +9,8 @@ Public MustInherit Class RadControl
 
     Public Sub New()
         SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.UserPaint, True)
+        ' Each of two quick clicks is a click of its own (a box toggles twice), not a double click.
+        SetStyle(ControlStyles.StandardDoubleClick, False)
     End Sub
 
     Public Property TextValue() As String
