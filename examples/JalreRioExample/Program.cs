@@ -2,20 +2,21 @@ using System;
 using System.Threading;
 using JalreRio;
 
-// Goes online with JalreRio.Driver (on its in-process board model, or with "lan" over LAN to the
-// board stand-in), jogs axis 0 by the given length at 10 units/s and prints where it stopped.
+// Goes online with JalreRio.Driver ("sim" on its in-process board model, "lan" over LAN to the
+// board stand-in, "usb" to the FTD2XX stand-in), jogs axis 0 by the given length at 10 units/s
+// and prints where it stopped.
 static class Program
 {
     static void Main(string[] args)
     {
-        bool Lan = args.Length > 0 && args[0] == "lan";
+        string Link = args.Length > 0 ? args[0] : "sim";
         double Length = args.Length > 1 ? double.Parse(args[1], System.Globalization.CultureInfo.InvariantCulture) : 5;
         var D = new Driver();
         var Online = new ManualResetEvent(false);
         var Stopped = new ManualResetEvent(false);
         D.OnlineChanged += Value => { if (Value) Online.Set(); };
         D.AxisStoped += (Axis, Manual) => Stopped.Set();
-        D.Open(Lan ? "192.168.11.100" : "", "", 3, 1, null, !Lan);
+        D.Open(Link == "lan" ? "192.168.11.100" : "Brineto PC-Pro", "", 3, 1, null, Link == "sim");
         if (!Online.WaitOne(30000))
         {
             Console.WriteLine("Offline.");

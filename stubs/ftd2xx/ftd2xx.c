@@ -3,6 +3,7 @@
  * through it by their description:
  *   "Brineto PC+"      the CNC controller that 011_ElveTro's Driver drives (MainModule.vb protocol)
  *   "Brineto Remote+"  the USB remote key pad of 013_RadRemote and of ElveTro's Driver
+ *   "Brineto PC-Pro"   the board that 012_JalreRio's Driver drives (its Simulator's register model)
  * Each device is a section below with its own reset, write and tick functions and a line in
  * Devices[]; another device goes in a section of its own.
  * Built by stubs/ftd2xx/ftd2xx.csproj (gcc -shared -fPIC) as libftd2xx.so, which Mono loads for
@@ -16,6 +17,7 @@
  *                       example "133 0") are sent as they arrive
  *   FTD2XX_STUB_EEPROM  a file that keeps the controller memory (256 words) between runs
  *   FTD2XX_STUB_SERIAL  the controller's serial number (default 1001)
+ *   FTD2XX_STUB_FLASH   a file that keeps the PC-Pro's flash (25 slots of 12 bytes) between runs
  */
 #include <pthread.h>
 #include <stdio.h>
@@ -321,10 +323,120 @@ static void pad_tick(Device *d, double seconds)
     }
 }
 
+/* ---- "Brineto PC-Pro": the board of JalreRio.Driver ------------------------------------------
+ * The register model of JalreRio's Simulator. From the PC: register/value byte pairs; a register
+ * with 0x80 queues a motion entry and 0x40 ends a step (0.5 ms): pulse counts in registers 0..7,
+ * directions in register 8 (bit set: positive). Other pairs set the register at once; register
+ * 127 runs a command: 128 reset, 30 abort, and the board's 6 clock, 7 set clock, 10 identity
+ * (argument 1: tag + 1), 60/70 read/write a flash slot, 80 registration. Data are registers
+ * 40..51, the request number 52, the argument 53, the memory type 54.
+ * To the PC, every 20 ms: 64 bytes, outputs enabled as ready axes in 4, board flags in 5 (time
+ * locks kept), the executed step in 32..35, the answer in 40..51 with its request number in 52.
+ * It knows no registration code: every code is refused and memory access is never granted, so
+ * the clock cannot be set. */
+#define PP_QUEUE 32768
+
+static struct {
+    unsigned char o[128], in[64], queue[PP_QUEUE];
+    unsigned write, read, count, index;
+    int odd, pulse[8];
+    double steps, since_frame;
+} pp;
+static unsigned char pp_flash[25][12];
+static int pp_tag, pp_flash_loaded;
+
+static void pp_memory(int save)
+{
+    const char *name = getenv("FTD2XX_STUB_FLASH");
+    FILE *f;
+    if (!name || !(f = fopen(name, save ? "wb" : "rb"))) return;
+    if (save) fwrite(pp_flash, sizeof pp_flash, 1, f);
+    else if (fread(pp_flash, sizeof pp_flash, 1, f) != 1) memset(pp_flash, 0, sizeof pp_flash);
+    fclose(f);
+}
+
+static void pp_reset(Device *d)
+{
+    memset(&pp, 0, sizeof pp);
+    pp.write = pp.read = pp.count = pp.index = 1;
+    pp.odd = -1;
+    if (!pp_flash_loaded++) pp_memory(0);
+}
+
+static void pp_command(int code)
+{
+    unsigned char a[12] = { 0 }, *o = pp.o;
+    time_t now = time(NULL);
+    struct tm *t = localtime(&now);
+    int serial = getenv("FTD2XX_STUB_SERIAL") ? atoi(getenv("FTD2XX_STUB_SERIAL")) : 1001;
+    switch (code) {
+    case 128: pp_reset(NULL); return;
+    case 30: pp.write = pp.read; pp.count = pp.index; return;
+    case 6: case 7:
+        a[0] = t->tm_sec; a[1] = t->tm_min; a[2] = t->tm_hour; a[3] = t->tm_mday; a[4] = t->tm_mon + 1;
+        a[5] = (t->tm_year + 1900) & 0xFF; a[6] = (t->tm_year + 1900) >> 8;
+        break;
+    case 10:
+        if (o[53] == 1) pp_tag++;
+        a[0] = serial; a[1] = serial >> 8; a[2] = serial >> 16; a[3] = serial >> 24;
+        a[4] = 15; a[5] = 1; a[6] = 2024 & 0xFF; a[7] = 2024 >> 8; /* product date */
+        a[8] = pp_tag; a[9] = pp_tag >> 8;
+        break;
+    case 60: if (o[54] == 0 && o[53] < 25) memcpy(a, pp_flash[o[53]], 12); break;
+    case 70: if (o[54] == 0 && o[53] < 25) { memcpy(pp_flash[o[53]], o + 40, 12); pp_memory(1); } break;
+    case 80: break; /* no code is known: a[0] = 0 */
+    default: return;
+    }
+    memcpy(pp.in + 40, a, 12);
+    pp.in[52] = o[52];
+}
+
+static void pp_write(Device *d, const unsigned char *bytes, int n)
+{
+    for (int i = 0; i < n; i++) {
+        if (pp.odd < 0) { pp.odd = bytes[i]; continue; }
+        int r = pp.odd, v = bytes[i];
+        pp.odd = -1;
+        if (r & 0x80) {
+            pp.queue[pp.write] = r;
+            pp.queue[(pp.write + 1) % PP_QUEUE] = v;
+            pp.write = (pp.write + 2) % PP_QUEUE;
+            if (r & 0x40) pp.count++;
+        } else {
+            pp.o[r] = v;
+            if (r == 127) { pp_command(v); pp.o[127] = 0; }
+        }
+    }
+}
+
+static void pp_tick(Device *d, double seconds)
+{
+    int fl;
+    /* 2000 steps a second, as long as steps are queued */
+    for (pp.steps += seconds * 2000; pp.steps >= 1 && pp.index != pp.count; pp.steps--) {
+        do {
+            fl = pp.queue[pp.read];
+            pp.o[fl & 0x3F] = pp.queue[(pp.read + 1) % PP_QUEUE];
+            pp.read = (pp.read + 2) % PP_QUEUE;
+        } while (!(fl & 0x40));
+        pp.index++;
+        for (int axis = 0; axis < 8; axis++)
+            pp.pulse[axis] += (pp.o[8] >> axis & 1) ? pp.o[axis] : -pp.o[axis];
+    }
+    if (pp.index == pp.count) pp.steps = 0;
+    if ((pp.since_frame += seconds) < 0.02) return;
+    pp.since_frame = 0;
+    pp.in[4] = pp.o[9];
+    pp.in[5] = 0x20;
+    for (int i = 0; i < 4; i++) pp.in[32 + i] = pp.index >> 8 * i;
+    put(d, pp.in, 64);
+}
+
 /* ---- the D2XX functions ---------------------------------------------------------------------- */
 static Device Devices[] = {
     { "Brineto PC+", pc_reset, pc_write, pc_tick },
     { "Brineto Remote+", pad_reset, pad_write, pad_tick },
+    { "Brineto PC-Pro", pp_reset, pp_write, pp_tick },
 };
 #define DEVICE_COUNT (int)(sizeof Devices / sizeof Devices[0])
 

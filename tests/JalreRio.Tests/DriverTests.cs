@@ -10,11 +10,12 @@ public class DriverTests
 {
     static bool BoardStarted;
 
-    /// <summary>Opens a driver on the in-process board model, or over LAN to the board stand-in
-    /// (the code's 192.168.11.100 goes to 127.0.0.1 by the LANAddress setting).</summary>
-    static Driver Online(bool Lan)
+    /// <summary>Opens a driver on the in-process board model ("sim"), over LAN to the board
+    /// stand-in (the code's 192.168.11.100 goes to 127.0.0.1 by the LANAddress setting) or over
+    /// USB to the FTD2XX stand-in's "Brineto PC-Pro".</summary>
+    static Driver Online(string Link)
     {
-        if (Lan && !BoardStarted)
+        if (Link == "lan" && !BoardStarted)
         {
             BoardStarted = true;
             new Thread(() => Board.Run("127.0.0.1", () => false)) { IsBackground = true }.Start();
@@ -22,7 +23,7 @@ public class DriverTests
         var D = new Driver();
         var Up = new ManualResetEvent(false);
         D.OnlineChanged += v => { if (v) Up.Set(); };
-        D.Open(Lan ? "192.168.11.100" : "", "Brineto Remote-Pro,Brineto Remote+", 3, 1, null, !Lan);
+        D.Open(Link == "lan" ? "192.168.11.100" : "Brineto PC-Pro", "Brineto Remote-Pro,Brineto Remote+", 3, 1, null, Link == "sim");
         Assert.True(Up.WaitOne(10000));
         Assert.NotEqual(0, (int)(D.Status.Control & Driver.ControlStatus.Enabled));
         foreach (Axis A in D.Axes) A.Enabled = true;
@@ -36,11 +37,13 @@ public class DriverTests
     }
 
     [Theory]
-    [InlineData(false)]
-    [InlineData(true)]
-    public void JogToLengthAndStopWithBacklash(bool Lan)
+    [InlineData("sim")]
+    [InlineData("lan")]
+    [InlineData("usb")]
+    public void JogToLengthAndStopWithBacklash(string Link)
     {
-        Driver D = Online(Lan);
+        Driver D = Online(Link);
+        bool Counted = Link != "usb"; // the board model's pulses, in this process
         int Moves = 0;
         var Stops = new System.Collections.Concurrent.ConcurrentQueue<bool>();
         D.LocationChanged += L => Moves++;
@@ -51,7 +54,7 @@ public class DriverTests
         D.Jog(1, 2, 10);
         Wait(() => Stops.Count == 1);
         Assert.Equal(2, D.Axes[1].Location, 9);
-        Assert.Equal(200, Simulator.Controller.Pulse[1] - P0);
+        if (Counted) Assert.Equal(200, Simulator.Controller.Pulse[1] - P0);
         Assert.True(Moves > 5);
 
         // A long jog ended by Stop ramps down and reports a manual stop; the reversal adds 5
@@ -67,7 +70,7 @@ public class DriverTests
         Assert.True(Manual);
         double Back = D.Axes[1].Location;
         Assert.InRange(Back, -2, 1.5);
-        Assert.Equal(Math.Round(Back / 0.01) - 5, Simulator.Controller.Pulse[1] - P0);
+        if (Counted) Assert.Equal(Math.Round(Back / 0.01) - 5, Simulator.Controller.Pulse[1] - P0);
         Assert.Equal(Driver.AxisFlag.None, D.Status.Jog);
         D.Close();
     }
@@ -75,7 +78,7 @@ public class DriverTests
     [Fact]
     public void PathRunsToItsEnd()
     {
-        Driver D = Online(false);
+        Driver D = Online("sim");
         ToolPath P = D.MainPath;
         P.Feed = 20;
         P.Traverse = 40;
@@ -103,7 +106,7 @@ public class DriverTests
         var Offline = new Driver();
         Assert.Null(Offline.ReadControllerMemory(Driver.MemoryType.ControllerFlash, 0));
 
-        Driver D = Online(true);
+        Driver D = Online("lan");
         D.SetOutPort(0, (Driver.IOPin)0x80000005);
         Wait(() => Simulator.Controller.OutPort == (Driver.IOPin)0x80000005);
         Assert.Equal(1001u, D.Serial);
@@ -118,7 +121,7 @@ public class DriverTests
     [Fact]
     public void TimeLocksAgainstTheBoardClock()
     {
-        Driver D = Online(true);
+        Driver D = Online("lan");
         var T = new TimeLock(D);
         Assert.Equal(DateTime.Now.Date, D.InternalClock.Date);
         while (T.GetTimeLockKeys() != null) T.RemoveTimeLock(T.GetTimeLockKeys()[0]);
