@@ -158,7 +158,10 @@ Public Class Path
             ' A full turn: the end point equals the start point, so the closing move returns to
             ' XO, YO.
             Grph.Reset() : Angle2 = IIf(Rotation = Driver.RotationFlags.CW, -360, 360)
-            Grph.AddArc((I - R) * IMainStep, (J - R) * IMainStep, 2 * R * IMainStep, 2 * R * IMainStep, Angle1 * CSng(180 / Math.PI), Angle2)
+            ' Added as two half turns: a whole-turn arc is drawn from angle 0 whatever its start
+            ' under libgdiplus.
+            Grph.AddArc((I - R) * IMainStep, (J - R) * IMainStep, 2 * R * IMainStep, 2 * R * IMainStep, Angle1 * CSng(180 / Math.PI), Angle2 / 2)
+            Grph.AddArc((I - R) * IMainStep, (J - R) * IMainStep, 2 * R * IMainStep, 2 * R * IMainStep, Angle1 * CSng(180 / Math.PI) + Angle2 / 2, Angle2 / 2)
             Grph.Flatten()
             Dim Points() As PointF = Grph.PathData.Points
             Dim XO As Single = XValue, YO As Single = YValue
@@ -411,7 +414,8 @@ Public Class Path
         Dim MaxCount As Integer = FFollower + 1024
         Do
             TI = FFollower And 1023
-            If FLength < FData(TI) Then Exit Do
+            ' Only chunks that were sent can be used up.
+            If FLength < FData(TI) OrElse FFollower = FHeader Then Exit Do
             FLength -= FData(TI) : FFollower += 1
             ' Using up more than 1024 entries means the ring has wrapped. Length 1 is returned as
             ' the signal, with no position.
