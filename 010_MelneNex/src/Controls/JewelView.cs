@@ -150,9 +150,9 @@ namespace MelneNex.Controls
                 // Polar mode draws nothing, not even the border.
                 return;
             }
-            // Origin at the bottom inset, shifted by MoveY; with Y flipped below, pattern Y grows
-            // upward.
-            g.TranslateTransform(0, (float)(size.Height - Space + MoveY));
+            // Origin at the bottom centre, shifted by MoveY; with Y flipped below, pattern Y grows
+            // upward and X runs from -RealSize.Width / 2 to RealSize.Width / 2.
+            g.TranslateTransform(size.Width >> 1, (float)(size.Height - Space + MoveY));
 
             size = new Size(size.Width - 2 * Space, size.Height - 2 * Space);
             // Zoom fills the inner area and crops; otherwise the pattern fits. The height budget
