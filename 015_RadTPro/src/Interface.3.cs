@@ -5,10 +5,7 @@ using System.Windows.Forms;
 using Microsoft.Win32;
 using JalreRio;
 using RadTPro;
-using RadTPro.CommandFunction;
 using RadTPro.Tools;
-using RadTPro.Parameters;
-using RadTPro.Graphics;
 
 namespace RadTPro
 {

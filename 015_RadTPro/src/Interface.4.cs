@@ -132,7 +132,16 @@ namespace RadTPro
             AnalogPin = 0x0020,
             Data = 0x0100,
             NewParameter = 0x0200,
-            AFunction = 0x0400
+            AFunction = 0x0400,
+            MachAnalogPin = 0x0800,
+            Toggle = 0x1000,
+            Pulse = 0x2000,
+            Select = 0x4000,
+            Value = 0x8000,
+            PosValue = 0x10000,
+            ValueWrite = 0x20000,
+            Signal = 0x40000,
+            Sensor = 0x80000
         }
 
         public delegate void Method(Link Link, Flag Flag);
@@ -701,6 +710,8 @@ namespace RadTPro
                 if (C.GetType() == typeof(Panel))
                     C.SendToBack();
 
+            Platform.Paint -= EditPlatform_Paint;
+            Platform.Paint -= Platform_Paint;
             if (EditMode)
             {
                 Platform.Paint += new PaintEventHandler(EditPlatform_Paint);

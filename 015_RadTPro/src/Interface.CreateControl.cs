@@ -689,7 +689,7 @@ namespace RadTPro
             Scroll.Slider.FlatAppearance.BorderSize = Registry.GetInt(Reg, "Border", 1);
 
             // The range is fixed here, so any stored range value is not applied to the scroll bar.
-            Scroll.SetRange(0, 100, 10);
+            Scroll.SetRange(0, 100, 10, 0);
 
             Scroll.Enabled = Registry.GetBool(Reg, "Enabled", true);
 
@@ -779,6 +779,15 @@ namespace RadTPro
                     // Events are hooked only for an enabled box at run time; each pointer or focus
                     // exit goes through GCodeBox_Leave.
                     ParentTab.GCodeBox = NGCodeBox;
+                    // The shared box comes back on every rebuild, so its handlers are taken off
+                    // before they are added.
+                    NGCodeBox.RunFromHere -= GCodeBox_RunFromHere;
+                    NGCodeBox.BlockChanged -= GCodeBox_BlockChanged;
+                    NGCodeBox.GetInformation -= GCodeBox_GetInformation;
+                    NGCodeBox.Leave -= GCodeBox_Leave;
+                    NGCodeBox.MouseLeave -= GCodeBox_Leave;
+                    NGCodeBox.Slider.Leave -= GCodeBox_Leave;
+                    NGCodeBox.Slider.MouseLeave -= GCodeBox_Leave;
                     NGCodeBox.RunFromHere += GCodeBox_RunFromHere;
                     NGCodeBox.BlockChanged += GCodeBox_BlockChanged;
                     NGCodeBox.GetInformation += GCodeBox_GetInformation;

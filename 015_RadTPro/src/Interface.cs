@@ -222,7 +222,7 @@ namespace RadTPro
 
         private void SetDXF()
         {
-            // Matching is by substring, so the default "bottomleft" resolves to LeftBottom.
+            // Matching is by substring, so the default "bottomleft" resolves to BottomLeft.
             // "None", or a value matching nothing, leaves StartPoint unchanged.
             string sp = Registry.GetStr(DXFReg, "StartPoint", "bottomleft", "FirstPoint,LeftBottom,RightBottom,LeftTop,RightTop,None").ToLower(Registry.Culture);
             if (sp.Contains("firstpoint"))
@@ -233,22 +233,22 @@ namespace RadTPro
             {
                 if (sp.Contains("bottom"))
                 {
-                    RadDXF.StartPoint = MidaRo.Interpreter.StartPoints.LeftBottom;
+                    RadDXF.StartPoint = MidaRo.Interpreter.StartPoints.BottomLeft;
                 }
                 else if (sp.Contains("top"))
                 {
-                    RadDXF.StartPoint = MidaRo.Interpreter.StartPoints.LeftTop;
+                    RadDXF.StartPoint = MidaRo.Interpreter.StartPoints.TopLeft;
                 }
             }
             else if (sp.Contains("right"))
             {
                 if (sp.Contains("top"))
                 {
-                    RadDXF.StartPoint = MidaRo.Interpreter.StartPoints.RightTop;
+                    RadDXF.StartPoint = MidaRo.Interpreter.StartPoints.TopRight;
                 }
                 else if (sp.Contains("bottom"))
                 {
-                    RadDXF.StartPoint = MidaRo.Interpreter.StartPoints.RightBottom;
+                    RadDXF.StartPoint = MidaRo.Interpreter.StartPoints.BottomRight;
                 }
             }
 
@@ -477,6 +477,8 @@ namespace RadTPro
                 else SolteZa.MainPath.AddEmpty(RadGC.Text);
             }
             LocationAdded = false;
+            // G04 (dwell) holds for its own block only.
+            G04 = false;
         }
 
         private void RadGC_GChanged(int Value)
@@ -524,6 +526,9 @@ namespace RadTPro
                     break;
 
 
+                case 90:
+                    G91 = false;
+                    break;
                 case 91:
                     G91 = true;
                     break;

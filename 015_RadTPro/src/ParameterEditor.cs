@@ -711,7 +711,7 @@ enum ValueTypes{String,Interger,Float,Double,Color,Link}
 			RegistryKey Key=Interface.MachineReg.CreateSubKey("Keyboard");
 			RegistryKey RegKey=Key.CreateSubKey(KeyboardAdd);
 			bool Enbl=Registry.GetBool(RegKey,"Enabled",true);
-			string Link=Interface.StaticInterface.GetLink(RegKey,"[function]");
+			string Link=Interface.StaticInterface.GetLink(RegKey,"[function]")?.Command.Name;
 			string RegKeyAddress=RegKey.ToString();
 			// Adding a key that already exists leaves the tree unchanged.
 			if(ParameterList.SelectedNode.Nodes.ContainsKey(RegKeyAddress)){return;}
@@ -733,7 +733,7 @@ enum ValueTypes{String,Interger,Float,Double,Color,Link}
 					int Stg=Registry.GetInt(RegKey,"Duration",5000);
 					int Itvl=Registry.GetInt(RegKey,"Interval",60000);
 					Link=Registry.GetStr(RegKey,"InitLink","","[function]");
-					string EndLink=Interface.StaticInterface.GetLink(RegKey,"[function]");
+					string EndLink=Interface.StaticInterface.GetLink(RegKey,"[function]")?.Command.Name;
 					RegKeyAddress=RegKey.ToString();
 					if(!ParameterList.SelectedNode.Nodes.ContainsKey(RegKeyAddress)){
 						AddNode(RegKey,
