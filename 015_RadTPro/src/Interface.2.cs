@@ -682,7 +682,7 @@ namespace RadTPro
                 {
                     float Tmp;
                     RegistryKey RK = (RegistryKey)C.Tag;
-                    if ((Pan & (Pans.Left | Pans.Top)) == (Pans.Left | Pans.Top))
+                    if ((Pan & (Pans.Center | Pans.Middle)) == (Pans.Center | Pans.Middle))
                     {
                         // Moving adds the offset since the last step to a stored position clamped
                         // into range and kept at 1 or more. X and Y count from mouse-down but the

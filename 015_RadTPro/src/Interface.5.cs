@@ -224,7 +224,7 @@ namespace RadTPro
 
         /// <summary>
         /// Loads the image file named under Name (a path from the program's folder or a full
-        /// path); with FitImage other than None it is scaled to fit Size.
+        /// path); with FitImage true it is scaled to fit Size.
         /// </summary>
         Image LoadImage(RegistryKey Reg, string Name, Size Size)
         {
@@ -233,7 +233,7 @@ namespace RadTPro
             File = Path.Combine(Application.StartupPath, File);
             if (!System.IO.File.Exists(File)) return null;
             Image I = Image.FromFile(File);
-            if (Registry.GetStr(Reg, "FitImage", "None", "None,Fit").ToLower() == "none" || Size.Width < 1 || Size.Height < 1) return I;
+            if (!Registry.GetBool(Reg, "FitImage", false) || Size.Width < 1 || Size.Height < 1) return I;
             float K = Math.Min((float)Size.Width / I.Width, (float)Size.Height / I.Height);
             return new Bitmap(I, Math.Max(1, (int)(I.Width * K)), Math.Max(1, (int)(I.Height * K)));
         }
@@ -516,17 +516,18 @@ namespace RadTPro
         }
 
         /// <summary>
-        /// Asks the linked commands of the shown elements for their state and shows it.
+        /// Asks the linked commands of the elements on the form and on the shown tab for their
+        /// state and shows it.
         /// </summary>
         void Update(Updates What)
         {
-            if (Platform == null) return;
-            foreach (Control C in Platform.Controls) Update(C, What);
+            if (Platform == null || myActiveTab == null) return;
+            foreach (Control C in Platform.Controls)
+                if (C.GetType() != typeof(Panel) || C == myActiveTab.Panel) Update(C, What);
         }
 
         void Update(Control C, Updates What)
         {
-            if (!C.Visible) return;
             Link L = C.Tag as Link;
             if (L != null && L.Command != null)
             {

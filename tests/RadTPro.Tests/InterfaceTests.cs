@@ -1,0 +1,228 @@
+using System;
+using System.Linq;
+using System.Windows.Forms;
+using Microsoft.Win32;
+using MelneNex.Controls;
+using Xunit;
+using static RadTPro.Tests.Env;
+
+namespace RadTPro.Tests
+{
+    public class InterfaceTests
+    {
+        static readonly MouseEventArgs Left = new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0);
+
+        static Control Find(string Text)
+        {
+            return Controls(Interface.Platform).First(c => c.Text == Text);
+        }
+
+        static void Menu(Interface I, string Item)
+        {
+            ToolStripItem T = Get<ContextMenuStrip>(I, "PlatformRCBase").Items.Cast<ToolStripItem>().First(i => i.Text == Item);
+            Call(I, "PlatformRCBase_Click", T, EventArgs.Empty);
+        }
+
+        static void ElementMenu(Interface I, Control C, string Item)
+        {
+            I.GetType().GetField("SelectedControl", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).SetValue(I, C);
+            ToolStripItem T = Get<ContextMenuStrip>(I, "PlatformRCControls").Items.Cast<ToolStripItem>().First(i => i.Text == Item);
+            Call(I, "PlatformRCControls_Click", T, EventArgs.Empty);
+        }
+
+        [Fact]
+        public void EmptyRegistryStartsInEditModeWithDefaults()
+        {
+            Interface I = Start();
+            Assert.True(I.EditMode);
+            RegistryKey D = Interface.MachineReg.OpenSubKey("Display");
+            Assert.Equal("10", D.GetValue("Height"));
+            Assert.Equal("18", D.GetValue("Width"));
+            Assert.True(Interface.SolteZa.AxisCount > 0);
+            Assert.Contains(Get<ContextMenuStrip>(I, "PlatformRCBase").Items.Cast<ToolStripItem>(), i => i.Text == "Add Button");
+        }
+
+        static Interface Prepared(string Lock = "", string Password = "")
+        {
+            return Start(M =>
+            {
+                Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\\RadTPro").SetValue("Password", Password);
+                RegistryKey T = Element(M.CreateSubKey("Display"), "Tab1", "Text", "Main", "%", Lock, "Enabled", "True");
+                Element(T, "Element110", "Type", "Button", "Text", "Out", "Link", "Output 1", "Left", "1", "Top", "1", "Width", "2");
+                Element(T, "Element120", "Type", "Signal", "Text", "Lamp", "Link", "Output 1", "Left", "3", "Top", "1", "Width", "2");
+                Element(T, "Element130", "Type", "Value", "Text", "", "Link", "Velocity", "Left", "5", "Top", "1", "Width", "2");
+                Element(T, "Element140", "Type", "Toggle", "Text", "Two", "Link", "Output 2", "Left", "7", "Top", "1", "Width", "2");
+                Element(T, "Element150", "Type", "Label", "Text", "Feed", "Link", "Feed", "Format", "0", "Left", "9", "Top", "1");
+                Element(M, "GCode\\M3", "Link", "Output 3");
+            });
+        }
+
+        [Fact]
+        public void PreparedRegistryBuildsTabsAndLinkedElements()
+        {
+            Interface I = Prepared();
+            Assert.False(I.EditMode);
+            Button B = (Button)Find("Out");
+            Assert.Equal("Output", ((Interface.Link)B.Tag).Command.Name);
+            Assert.Contains(Controls(Interface.Platform), c => c is Button && c.Text == "Main");
+            Assert.True(B.Parent.Visible, "tab 1 is shown");
+        }
+
+        [Fact]
+        public void RunModeElementsActOnTheirLinks()
+        {
+            Interface I = Prepared();
+            Signal Lamp = (Signal)Find("Lamp");
+            Call(I, "BMouseDown", Find("Out"), Left);
+            Call(I, "BMouseUp", Find("Out"), Left);
+            Call(I, "RTimer_Tick", null, EventArgs.Empty);
+            Assert.True(Lamp.SignalOn);
+            ((CheckBox)Find("Two")).Checked = true;
+            Assert.Equal(3u, Get<uint>(I, "Outputs"));
+            TextBox V = Controls(Interface.Platform).OfType<TextBox>().First();
+            V.Text = "50";
+            Call(I, "ValueKeyPress", V, new KeyPressEventArgs('\r'));
+            Interface.Link L = (Interface.Link)V.Tag;
+            L.Command.Method(L, Interface.Flag.Get);
+            Assert.Equal(50, L.Value);
+            Call(I, "RTimer_Tick", null, EventArgs.Empty);
+            Assert.Contains(Controls(Interface.Platform), c => c is Label && c.Text == "Feed 10");
+        }
+
+        [Fact]
+        public void EditModeAddsMovesStylesAndDeletes()
+        {
+            Interface I = Start();
+            Call(I, "PlatformBase_MouseDown", Interface.Platform, new MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0));
+            Call(I, "PlatformBase_MouseUp", Interface.Platform, Left);
+            Menu(I, "Add Button");
+            Call(I, "PlatformBase_MouseDown", Interface.Platform, new MouseEventArgs(MouseButtons.Right, 1, (int)(3.5 * Interface.BlockWidth), 2, 0));
+            Menu(I, "Add Label");
+            RegistryKey D = Interface.MachineReg.OpenSubKey("Display", true);
+            Assert.Equal("Button", D.OpenSubKey("Element110").GetValue("Type"));
+            Assert.Equal("Label", D.OpenSubKey("Element120").GetValue("Type"));
+
+            Control B = Find("B");
+            Call(I, "EditControl_MouseMove", B, new MouseEventArgs(MouseButtons.None, 0, B.Width / 2, B.Height / 2, 0));
+            Call(I, "EditControl_MouseDown", B, new MouseEventArgs(MouseButtons.Left, 1, B.Width / 2, B.Height / 2, 0));
+            Call(I, "EditControl_MouseMove", B, new MouseEventArgs(MouseButtons.Left, 0, B.Width / 2 + (int)Interface.BlockWidth, B.Height / 2, 0));
+            Assert.Equal("2", D.OpenSubKey("Element110").GetValue("Left"));
+            Assert.Equal(Interface.Space + (int)Math.Round(Interface.BlockWidth), B.Left, 1);
+
+            D.OpenSubKey("Element110", true).SetValue("BackColor", "Red");
+            ElementMenu(I, Find("B"), "Copy Style");
+            Func<Control> Second = () => Controls(Interface.Platform).First(c => (c.Tag as RegistryKey)?.Name.EndsWith("Element120") == true);
+            ElementMenu(I, Second(), "Paste Style");
+            Assert.Equal("", D.OpenSubKey("Element120").GetValue("BackColor"));
+            D.OpenSubKey("Element120", true).SetValue("Type", "Button");
+            Menu(I, "Refresh");
+            ElementMenu(I, Second(), "Paste Style");
+            Assert.Equal("Red", D.OpenSubKey("Element120").GetValue("BackColor"));
+            Assert.Equal("4", D.OpenSubKey("Element120").GetValue("Left"));
+            OnDialog<EPropertyForm>(F =>
+            {
+                Assert.True(Get<TreeView>(Get<ParameterEditor>(F, "PEditor"), "ParameterList").Nodes.Count > 10);
+                F.Close();
+            }, () => ElementMenu(I, Second(), "Properties"));
+
+            ElementMenu(I, Find("B"), "Delete");
+            Assert.DoesNotContain("Element110", D.GetSubKeyNames());
+
+            Call(I, "PlatformBase_MouseDown", Interface.Platform, new MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0));
+            Menu(I, "Add Tab");
+            Assert.Contains("Tab1", D.GetSubKeyNames());
+            Assert.NotNull(Get<Array>(I, "Tab").GetValue(0));
+        }
+
+        [Fact]
+        public void OpensGCodeAndDxfIntoThePathAndReports()
+        {
+            Interface I = Start(M =>
+            {
+                RegistryKey T = Element(M.CreateSubKey("Display"), "Tab1");
+                Element(T, "Element110", "Type", "ToolPath", "Width", "6", "Height", "6");
+                Element(T, "Element120", "Type", "GCode", "Left", "7", "Width", "4", "Height", "6");
+                Element(T, "Element130", "Type", "ProgressBar", "Top", "7", "Width", "10");
+            });
+            I.OpenFile(File("part.nc", "G0 X10 Y10\nG91\nG1 X5 F600\nG90\nG1 X30 Y20\nG4 P1\nG1 X0\n"));
+            JalreRio.ToolPath P = Interface.SolteZa.MainPath;
+            Assert.Equal(30, P.Max[0], 3);
+            Assert.Equal(0, P.Min[0], 3);
+            ProgBar Bar = Controls(Interface.Platform).OfType<ProgBar>().First();
+            Assert.Contains("DX:30", Bar.Text.Replace(" ", ""));
+            GCodeBox G = Controls(Interface.Platform).OfType<GCodeBox>().First();
+            Call(I, "GCodeBox_RunFromHere", 3);
+            Assert.Equal(3, P.BlockNumber);
+
+            I.OpenFile(File("part.dxf", "0\nSECTION\n2\nENTITIES\n0\nLINE\n8\n0\n10\n0\n20\n0\n11\n40\n21\n15\n0\nENDSEC\n0\nEOF\n"));
+            Assert.Equal(40, P.Max[0] - P.Min[0], 3);
+            Assert.Equal(15, P.Max[1] - P.Min[1], 3);
+        }
+
+        [Fact]
+        public void SettingsTreeEditsAddsKeysAndOnlyAdminDeletes()
+        {
+            Interface I = Prepared();
+            Interface.MachineReg.CreateSubKey("Timer");
+            Interface.MachineReg.CreateSubKey("Keyboard");
+            ParameterEditor P = new ParameterEditor();
+            P.PartReg = Interface.MachineReg;
+            TreeView List = Get<TreeView>(P, "ParameterList");
+            Func<string, TreeNode> Node = T => List.Nodes.Cast<TreeNode>().First(n => n.Text == T);
+            List.SelectedNode = Node("GCode").Nodes.Cast<TreeNode>().First(n => n.Text.StartsWith("Feed ="));
+            Get<ComboBox>(P, "ValueBox").Text = "12.5";
+            Get<Button>(P, "SetButton").PerformClick();
+            Assert.Equal("12.5", Interface.MachineReg.OpenSubKey("GCode").GetValue("Feed"));
+            Call(P, "ParameterList_KeyDown", List, new KeyEventArgs(Keys.Delete));
+            Assert.Equal("12.5", Interface.MachineReg.OpenSubKey("GCode").GetValue("Feed"));
+
+            List.SelectedNode = Node("Timer");
+            OnDialog<TimerForm>(F => { Get<TextBox>(F, "TextBox").Text = "T1"; Get<Button>(F, "OK").PerformClick(); },
+                () => Call(P, "AddKey_Click", null, EventArgs.Empty));
+            Assert.Equal("60000", Interface.MachineReg.OpenSubKey("Timer\\T1").GetValue("Interval"));
+            List.SelectedNode = Node("Keyboard");
+            OnDialog<KeyboardForm>(F => Call(F, "KeyboardForm_KeyDown", F, new KeyEventArgs(Keys.F5)),
+                () => Call(P, "AddKey_Click", null, EventArgs.Empty));
+            Assert.Equal("", Interface.MachineReg.OpenSubKey("Keyboard\\F5").GetValue("Link"));
+            Assert.Contains(Node("Keyboard").Nodes.Cast<TreeNode>(), n => n.Text == "F5");
+        }
+
+        [Fact]
+        public void LockedTabAsksForThePassword()
+        {
+            Interface I = null;
+            OnDialog<PasswordForm>(F =>
+            {
+                Get<Input>(F, "PasswordValue").Value = "999";
+                Assert.False(Get<Button>(F, "OK").Enabled);
+                Get<Button>(F, "Cancel").PerformClick();
+            }, () => I = Prepared("Lock", "1234"));
+            Assert.False(Interface.Admin);
+            Assert.False(Find("Out").Parent.Enabled);
+            OnDialog<PasswordForm>(F =>
+            {
+                Get<Input>(F, "PasswordValue").Value = "1234";
+                Get<Button>(F, "OK").PerformClick();
+            }, () => I.ActiveTab = 0);
+            Assert.True(Interface.Admin);
+            Assert.True(Find("Out").Parent.Enabled);
+        }
+
+        [Fact]
+        public void RemoveUnusedKeepsOnlyKnownSettings()
+        {
+            Interface I = Prepared();
+            RegistryKey D = Interface.MachineReg.CreateSubKey("Display");
+            D.SetValue("Junk", "1");
+            D.CreateSubKey("Old").SetValue("Junk", "2");
+            D.CreateSubKey("Tab1").CreateSubKey("Element110").SetValue("Stale", "x");
+            I.RemoveUnused(Interface.MachineReg, false);
+            Assert.Null(D.GetValue("Junk"));
+            Assert.DoesNotContain("Old", D.GetSubKeyNames());
+            Assert.Null(D.OpenSubKey("Tab1\\Element110").GetValue("Stale"));
+            Assert.Equal("Button", D.OpenSubKey("Tab1\\Element110").GetValue("Type"));
+            Assert.Equal("Hide", D.GetValue("%"));
+            Assert.Contains("Out", Interface.MachineReg.OpenSubKey("Dictionary\\Display").GetValueNames());
+        }
+    }
+}
