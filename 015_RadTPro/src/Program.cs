@@ -14,6 +14,8 @@ namespace RadTPro
             Application.EnableVisualStyles();
             // Must run before the first window is created, or WinForms throws.
             Application.SetCompatibleTextRenderingDefault(false);
+            new Interface();
+            Application.Run(Interface.Platform);
         }
     }
 }
