@@ -338,7 +338,6 @@ namespace RadTPro
             AddCommand("Minimize", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Down) Platform.WindowState = FormWindowState.Minimized; });
             AddCommand("Exit", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Down) Platform.Close(); });
             AddCommand("Output", CommandType.OutPortPin | CommandType.Toggle | CommandType.Function, Output);
-            AddCommand("Input", CommandType.InPortPin | CommandType.Signal, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Get) L.Value = (SolteZa.Status.Input & Pin(L)) != 0 ? 1 : 0; });
             AddCommand("Running", CommandType.Status | CommandType.Signal, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Get) L.Value = Running ? 1 : 0; });
             AddCommand("Online", CommandType.Status | CommandType.Signal, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Get) L.Value = Online ? 1 : 0; });
             AddCommand("Velocity", CommandType.Value | CommandType.Parameter, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Get) L.Value = Math.Round(SolteZa.VelocityFactor * 100); else if (F == Flag.Set) SolteZa.VelocityFactor = (float)(Math.Max(0, Math.Min(100, L.Value)) / 100); });
@@ -479,7 +478,8 @@ namespace RadTPro
         void RTimer_Tick(object sender, EventArgs e)
         {
             JalreRio.ToolPath P = SolteZa.MainPath;
-            if (Running && !SolteZa.PathRunning)
+            Online = (SolteZa.Status.Control & JalreRio.Driver.ControlStatus.Enabled) != 0;
+            if (Running && (SolteZa.Status.Run & P.AxesMask) == JalreRio.Driver.AxisFlag.None)
             {
                 if (P.BlockCount > 0 && P.BlockNumber <= P.BlockCount)
                 {
@@ -679,8 +679,7 @@ namespace RadTPro
         void SetSystem()
         {
             string[] Names = { "X", "Y", "Z", "A", "B", "C" };
-            SolteZa.Open(Registry.GetBool(Brineto, "Simulation", true) ? "Simulator" : Registry.GetStr(Brineto, "Address", "127.0.0.1", true), "", 6, 1, Platform, false);
-            Online = SolteZa.Online;
+            SolteZa.Open(Registry.GetStr(Brineto, "Address", "127.0.0.1", true), "", 6, 1, Platform, Registry.GetBool(Brineto, "Simulation", true));
             for (int i = 0; i < 6; i++)
             {
                 RegistryKey R = SystemAxis[i];
