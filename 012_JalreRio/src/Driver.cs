@@ -410,6 +410,18 @@ namespace JalreRio {
             Axes[Index].SetStop();
         }
 
+        /// <summary>Runs the main path from its block in Direction; StopPath brings it to a stop.</summary>
+        public void Run(PathDirections Direction) { MainPath.SetRun(Direction); }
+        public void StopPath() { MainPath.SetStop(); }
+        /// <summary>The main path moves the axes of Index, in that order.</summary>
+        public void SetPathAxes(params int[] Index) {
+            ActivePath = MainPath = new ToolPath(this, Index.Length);
+            for (int i = 0; i < Index.Length; i++) MainPath.Axes[i] = Axes[Index[i]];
+            MainPath.SetAxesMask();
+        }
+        /// <summary>Feed override: 1 runs the path at its programmed feed.</summary>
+        public float VelocityFactor { get { return myVelocityFactor; } set { myVelocityFactor = value; } }
+
         /// <summary>Slave follows Master's location, Sign = -1 mirrored.</summary>
         public void Couple(int Master, int Slave, int Sign) {
             Axes[Master].CoupledIndex = Slave;

@@ -1211,8 +1211,8 @@ namespace JalreRio
         }
         /// <summary>
         /// Recomputes total and cutting length and the bounding boxes. Traverse endpoints go into
-        /// Max/Min, while feed moves and arcs go into WorkMax/WorkMin. The last block is skipped by
-        /// the loop bound. Both boxes always include the origin, since they start at 0.
+        /// Max/Min, while feed moves and arcs go into WorkMax/WorkMin, up to the last block. Both
+        /// boxes always include the origin, since they start at 0.
         /// </summary>
         public void Update() {
             Acc2 = Acc * 2f;
@@ -1223,7 +1223,7 @@ namespace JalreRio
                 WorkMin[index] = Min[index] = 0.0;
             }
             double lastLength = 0.0;
-            for (int blockIndex = 1; blockIndex < BlockCount; ++blockIndex) {
+            for (int blockIndex = 1; blockIndex <= BlockCount; ++blockIndex) {
                 ToolPath.Blocks block = BlockArray[blockIndex];
                 if (block.Length != lastLength) {
                     double length = block.Length - lastLength;

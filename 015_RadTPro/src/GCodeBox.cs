@@ -244,7 +244,7 @@ namespace RadTPro {
         }
       }
       else if (e.Button == MouseButtons.Right) {
-        if (InLine != -1 && (Interface.SolteZa.Status.Control & PCStatus.WORKING) == 0) {
+        if (InLine != -1 && (Interface.SolteZa.Status.Control & Driver.ControlStatus.Working) == 0) {
           Value = InLine;
           if (Blocks != null) {
             // BlockNumber is 1-based, matching the Blocks indexing in Paint.
@@ -394,7 +394,7 @@ namespace RadTPro {
 
     void SetInformationEvent() {
       // Not raised while the machine is WORKING or when no program is loaded.
-      if ((Interface.SolteZa.Status.Control & PCStatus.WORKING) == 0 && ListCount >= 0 && GetInformation != null) GetInformation(myValue + 1);
+      if ((Interface.SolteZa.Status.Control & Driver.ControlStatus.Working) == 0 && ListCount >= 0 && GetInformation != null) GetInformation(myValue + 1);
     }
 
     bool myShowLineNumber = false;

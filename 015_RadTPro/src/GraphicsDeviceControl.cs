@@ -5,8 +5,8 @@ using Microsoft.Xna.Framework.Graphics;
 namespace RadTPro
 {
     /// <summary>
-    /// A control drawn by a graphics device: the device is made when the control is created,
-    /// Initialize runs once then, and every paint calls Draw and shows the result.
+    /// A control drawn by a graphics device: the device is made when the control's handle is
+    /// first made, Initialize runs once then, and every paint calls Draw and shows the result.
     /// </summary>
     public abstract class GraphicsDeviceControl : Control
     {
@@ -20,15 +20,15 @@ namespace RadTPro
 
         public ServiceContainer Services { get { return myServices; } }
 
-        protected override void OnCreateControl()
+        protected override void OnHandleCreated(EventArgs e)
         {
-            if (!DesignMode)
+            if (!DesignMode && DeviceService == null)
             {
                 DeviceService = new GraphicsDeviceService(ClientSize.Width, ClientSize.Height);
                 myServices.AddService<IGraphicsDeviceService>(DeviceService);
                 Initialize();
             }
-            base.OnCreateControl();
+            base.OnHandleCreated(e);
         }
 
         protected override void OnPaint(PaintEventArgs e)

@@ -116,6 +116,7 @@ namespace RadTPro
             h = RunFromHere;
 
             SetGCode();
+            SetTable();
             SetDXF();
             SetExtensions(Machine);
             SetDisplay();
@@ -673,8 +674,8 @@ namespace RadTPro
         }
 
         /// <summary>
-        /// The axes of the driver from System\Axes, the path axes from System\ToolPath, then the
-        /// link: the Simulator, or the board at Address (LAN).
+        /// The link (the Simulator, or the board at Address over LAN), then the driver's axes from
+        /// System\Axes.
         /// </summary>
         void SetSystem()
         {
@@ -691,12 +692,20 @@ namespace RadTPro
                 A.MaxCourse = Registry.GetDbl(R, "MaxCourse", 1e13, "[double]");
                 A.MinCourse = Registry.GetDbl(R, "MinCourse", -1e13, "[double]");
             }
-            string[] PAxes = Registry.GetStr(ToolPath, "Axes", "X,Y,Z", true, "[path]").ToUpper().Split(',');
+        }
+
+        /// <summary>
+        /// The table the tool path view shows for axes without travel limits, from System\ToolPath.
+        /// </summary>
+        void SetTable()
+        {
             float[] Table = { 3000, 2000, 100, 360, 360, 360 };
-            for (int j = 0; j < Math.Min(8, PAxes.Length); j++)
+            JalreRio.ToolPath P = SolteZa.MainPath;
+            for (int j = 0; j < Math.Min(8, P.AxisCount); j++)
             {
-                MaxCG[j] = Registry.GetFloat(ToolPath, "Max" + PAxes[j].Trim(), j == 2 ? 0 : Table[Math.Min(j, 5)], "[float]");
-                MinCG[j] = Registry.GetFloat(ToolPath, "Min" + PAxes[j].Trim(), -Table[Math.Min(j, 5)], "[float]");
+                float T = Table[Math.Min(P.Axes[j].Index, 5)];
+                MaxCG[j] = Registry.GetFloat(ToolPath, "Max" + P.Axes[j].Name, P.Axes[j].Index == 2 ? 0 : T, "[float]");
+                MinCG[j] = Registry.GetFloat(ToolPath, "Min" + P.Axes[j].Name, -T, "[float]");
             }
         }
         #endregion

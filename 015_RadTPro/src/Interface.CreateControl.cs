@@ -800,13 +800,13 @@ namespace RadTPro
 
         /// <summary>
         /// Hands the progress bar back to normal updates once the pointer or focus leaves the
-        /// G-code box, unless status bit 0x0008 is set or the box or its slider still holds mouse
+        /// G-code box, unless the controller is working or the box or its slider still holds mouse
         /// capture.
         /// </summary>
         private void GCodeBox_Leave(object sender, EventArgs e)
         {
 
-            if ((SolteZa.Status.Control & 0x0008) == 0 && !GCodeBox.Capture && !GCodeBox.Slider.Capture)
+            if ((SolteZa.Status.Control & JalreRio.Driver.ControlStatus.Working) == 0 && !GCodeBox.Capture && !GCodeBox.Slider.Capture)
                 this.ProgressBar.Changed = true;
         }
 

@@ -285,6 +285,7 @@ namespace RadTPro
                 if (GetAxisIndex(A) >= 0) nAxes += "," + A;
             }
             ca = nAxes.Substring(1);
+            SolteZa.SetPathAxes(ca.Split(',').Select(GetAxisIndex).ToArray());
             #endregion
 
             MultiReference = Registry.GetBool(GCodeReg, "MultiReference", false);

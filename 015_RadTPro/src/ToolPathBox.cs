@@ -1087,7 +1087,7 @@ namespace RadTPro
                     // Under remote control the real travel limits of each axis are used and the
                     // table border is shown; travel of 1e13 or more means no limit, so the grid
                     // limits are used and the border is hidden.
-                    if ((JalreRio.Pcdmis.Control)(Interface.SolteZa.Status.Control & JalreRio.Pcdmis.Control.Remote) != 0)
+                    if ((JalreRio.Driver.ControlStatus)(Interface.SolteZa.Status.Control & JalreRio.Driver.ControlStatus.Remote) != 0)
                     {
                         BorderEnabled = true;
                         JalreRio.Axis I = Path.Axes[myViewAxis0];
@@ -1148,7 +1148,7 @@ namespace RadTPro
                 case Cordinates.Axes.XY:
                 case Cordinates.Axes.XYP:
                 case Cordinates.Axes.XYQ:
-                    if ((JalreRio.Pcdmis.Control)(Interface.SolteZa.Status.Control & JalreRio.Pcdmis.Control.Remote) != 0)
+                    if ((JalreRio.Driver.ControlStatus)(Interface.SolteZa.Status.Control & JalreRio.Driver.ControlStatus.Remote) != 0)
                     {
                         BorderEnabled = true;
                         JalreRio.Axis I = Path.Axes[myViewAxis0];

@@ -16,7 +16,7 @@ namespace RadTPro.Tests
         {
             return Start(M =>
             {
-                RegistryKey T = Element(M.CreateSubKey("Display"), "Tab1", "Text", "Main");
+                RegistryKey T = Element(M.CreateSubKey("Display"), "Tab1", "Text", "Main", "Enabled", "True");
                 Element(T, "Element110", "Type", "ToolPath", "Left", "1", "Top", "1", "Width", "6", "Height", "6");
                 Element(T, "Element120", "Type", "GCode", "Left", "7", "Top", "1", "Width", "4", "Height", "6");
             });
@@ -28,7 +28,7 @@ namespace RadTPro.Tests
             Interface I = WithPathTab();
             I.OpenFile(File("square.nc", Square));
             ToolPathBox Box = Get<ToolPathBox>(I, "ToolPathBox");
-            Box.CreateControl();
+            IntPtr H = Box.Handle;
             Box.SetPathLimit();
             Box.SetToolPath();
             using (Bitmap B = new Bitmap(Box.Width, Box.Height))
@@ -72,6 +72,7 @@ namespace RadTPro.Tests
             RadTPro.Registry.GetColor(K, "Back", Color.Empty);
             RadTPro.Registry.GetStr(K, "Name", "A");
             ParameterEditor P = new ParameterEditor();
+            IntPtr H = P.Handle;
             P.PartReg = M;
             TreeView List = Get<TreeView>(P, "ParameterList");
             ComboBox Box = Get<ComboBox>(P, "ValueBox");
@@ -110,7 +111,7 @@ namespace RadTPro.Tests
         [Fact]
         public void LocationBoxKeepsOnlyKnownAxes()
         {
-            Interface I = Start(M => Element(Element(M.CreateSubKey("Display"), "Tab1"), "Element110",
+            Interface I = Start(M => Element(Element(M.CreateSubKey("Display"), "Tab1", "Enabled", "True"), "Element110",
                 "Type", "Location", "Axes", "X,Q,Y", "Width", "4", "Height", "3"));
             Control L = Controls(Interface.Platform).First(c => c.GetType().Name == "LocationBox");
             Assert.Equal(2, Get<int>(L, "ItemsCount"));

@@ -13,18 +13,19 @@ using Xunit;
 namespace RadTPro.Tests
 {
     /// <summary>
-    /// Each test gets a fresh Software\RadTPro key in Mono's file registry under a HOME of its own
-    /// (set once, before the registry is first touched) and the Interface as Program makes it.
+    /// Each test gets a fresh Software\RadTPro key in Mono's file registry, under the HOME that
+    /// test.runsettings gives the test host, and the Interface as Program makes it.
     /// </summary>
     static class Env
     {
-        public static readonly string Home = Path.Combine(Path.GetTempPath(), "radtpro-tests-" + Guid.NewGuid().ToString("N"));
+        /// <summary>HOME, as test.runsettings gives it to the test host.</summary>
+        public static readonly string Home = Environment.GetEnvironmentVariable("HOME");
+
         const BindingFlags All = BindingFlags.Public | BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Static;
 
         static Env()
         {
             Directory.CreateDirectory(Home);
-            Environment.SetEnvironmentVariable("HOME", Home);
         }
 
         public static RegistryKey Fresh()
@@ -44,7 +45,10 @@ namespace RadTPro.Tests
             RegistryKey B = Fresh();
             B.SetValue("Simulation", "True");
             if (Prepare != null) Prepare(B.CreateSubKey("Machine"));
-            return new Interface();
+            Interface I = new Interface();
+            // Elements invoke their commands on the form's thread, as once the form is shown.
+            IntPtr H = Interface.Platform.Handle;
+            return I;
         }
 
         public static RegistryKey Element(RegistryKey Parent, string Name, params string[] Values)

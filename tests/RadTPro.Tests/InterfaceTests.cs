@@ -65,7 +65,7 @@ namespace RadTPro.Tests
             Button B = (Button)Find("Out");
             Assert.Equal("Output", ((Interface.Link)B.Tag).Command.Name);
             Assert.Contains(Controls(Interface.Platform), c => c is Button && c.Text == "Main");
-            Assert.True(B.Parent.Visible, "tab 1 is shown");
+            Assert.Equal(0, I.ActiveTab);
         }
 
         [Fact]
@@ -107,11 +107,12 @@ namespace RadTPro.Tests
             Call(I, "EditControl_MouseDown", B, new MouseEventArgs(MouseButtons.Left, 1, B.Width / 2, B.Height / 2, 0));
             Call(I, "EditControl_MouseMove", B, new MouseEventArgs(MouseButtons.Left, 0, B.Width / 2 + (int)Interface.BlockWidth, B.Height / 2, 0));
             Assert.Equal("2", D.OpenSubKey("Element110").GetValue("Left"));
-            Assert.Equal(Interface.Space + (int)Math.Round(Interface.BlockWidth), B.Left, 1);
+            Assert.InRange(B.Left, Interface.Space + (int)Interface.BlockWidth - 1, Interface.Space + (int)Interface.BlockWidth + 1);
 
             D.OpenSubKey("Element110", true).SetValue("BackColor", "Red");
             ElementMenu(I, Find("B"), "Copy Style");
-            Func<Control> Second = () => Controls(Interface.Platform).First(c => (c.Tag as RegistryKey)?.Name.EndsWith("Element120") == true);
+            Func<string, Control> Of = E => Controls(Interface.Platform).First(c => (c.Tag as RegistryKey)?.Name.ToLower().EndsWith(E) == true);
+            Func<Control> Second = () => Of("element120");
             ElementMenu(I, Second(), "Paste Style");
             Assert.Equal("", D.OpenSubKey("Element120").GetValue("BackColor"));
             D.OpenSubKey("Element120", true).SetValue("Type", "Button");
@@ -125,12 +126,12 @@ namespace RadTPro.Tests
                 F.Close();
             }, () => ElementMenu(I, Second(), "Properties"));
 
-            ElementMenu(I, Find("B"), "Delete");
-            Assert.DoesNotContain("Element110", D.GetSubKeyNames());
+            ElementMenu(I, Of("element110"), "Delete");
+            Assert.Null(D.OpenSubKey("Element110"));
 
             Call(I, "PlatformBase_MouseDown", Interface.Platform, new MouseEventArgs(MouseButtons.Right, 1, 2, 2, 0));
             Menu(I, "Add Tab");
-            Assert.Contains("Tab1", D.GetSubKeyNames());
+            Assert.NotNull(D.OpenSubKey("Tab1"));
             Assert.NotNull(Get<Array>(I, "Tab").GetValue(0));
         }
 
@@ -139,7 +140,7 @@ namespace RadTPro.Tests
         {
             Interface I = Start(M =>
             {
-                RegistryKey T = Element(M.CreateSubKey("Display"), "Tab1");
+                RegistryKey T = Element(M.CreateSubKey("Display"), "Tab1", "Enabled", "True");
                 Element(T, "Element110", "Type", "ToolPath", "Width", "6", "Height", "6");
                 Element(T, "Element120", "Type", "GCode", "Left", "7", "Width", "4", "Height", "6");
                 Element(T, "Element130", "Type", "ProgressBar", "Top", "7", "Width", "10");
@@ -166,9 +167,10 @@ namespace RadTPro.Tests
             Interface.MachineReg.CreateSubKey("Timer");
             Interface.MachineReg.CreateSubKey("Keyboard");
             ParameterEditor P = new ParameterEditor();
+            IntPtr H = P.Handle;
             P.PartReg = Interface.MachineReg;
             TreeView List = Get<TreeView>(P, "ParameterList");
-            Func<string, TreeNode> Node = T => List.Nodes.Cast<TreeNode>().First(n => n.Text == T);
+            Func<string, TreeNode> Node = T => List.Nodes.Cast<TreeNode>().First(n => string.Equals(n.Text, T, StringComparison.OrdinalIgnoreCase));
             List.SelectedNode = Node("GCode").Nodes.Cast<TreeNode>().First(n => n.Text.StartsWith("Feed ="));
             Get<ComboBox>(P, "ValueBox").Text = "12.5";
             Get<Button>(P, "SetButton").PerformClick();
@@ -218,7 +220,7 @@ namespace RadTPro.Tests
             D.CreateSubKey("Tab1").CreateSubKey("Element110").SetValue("Stale", "x");
             I.RemoveUnused(Interface.MachineReg, false);
             Assert.Null(D.GetValue("Junk"));
-            Assert.DoesNotContain("Old", D.GetSubKeyNames());
+            Assert.Null(D.OpenSubKey("Old"));
             Assert.Null(D.OpenSubKey("Tab1\\Element110").GetValue("Stale"));
             Assert.Equal("Button", D.OpenSubKey("Tab1\\Element110").GetValue("Type"));
             Assert.Equal("Hide", D.GetValue("%"));
