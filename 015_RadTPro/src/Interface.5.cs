@@ -116,6 +116,7 @@ namespace RadTPro
             h = RunFromHere;
 
             SetGCode();
+            SolteZa.MainPath.Traverse = Registry.GetFloat(GCodeReg, "Traverse", 50f, "[float+]");
             SetTable();
             SetDXF();
             SetExtensions(Machine);
