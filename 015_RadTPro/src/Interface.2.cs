@@ -391,6 +391,9 @@ namespace RadTPro
                     for (int j = 0; j < Tab.Panel.Controls.Count; j++)
                     {
                         Control C = Tab.Panel.Controls[j];
+                        // The shared progress bar comes back on every rebuild: its handlers are
+                        // taken off before they are added.
+                        C.MouseDown -= EditControl_MouseDown; C.MouseMove -= EditControl_MouseMove; C.MouseUp -= PlatformRCControls_MouseUp;
                         C.MouseDown += new MouseEventHandler(EditControl_MouseDown);
                         C.MouseMove += new MouseEventHandler(EditControl_MouseMove);
                         C.MouseUp += new MouseEventHandler(PlatformRCControls_MouseUp);
@@ -412,6 +415,7 @@ namespace RadTPro
                 else
                     if (c.Tag == null || !c.Tag.GetType().IsValueType)
                     {
+                        c.MouseDown -= EditControl_MouseDown; c.MouseMove -= EditControl_MouseMove; c.MouseUp -= PlatformRCControls_MouseUp;
                         c.MouseDown +=new MouseEventHandler(EditControl_MouseDown);
                         c.MouseMove +=new MouseEventHandler( EditControl_MouseMove);
                         c.MouseUp+=new MouseEventHandler(PlatformRCControls_MouseUp);

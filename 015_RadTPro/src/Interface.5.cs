@@ -127,6 +127,8 @@ namespace RadTPro
             SetActiveTab(0);
             ToolPathBox.ViewType = Registry.GetStr(ToolPath, "View", "X,Y", "[view]");
             ToolPathBox.SetTableLimit();
+            Platform.KeyDown += delegate (object s, KeyEventArgs e) { KeyboardLink(e, Flag.Down); };
+            Platform.KeyUp += delegate (object s, KeyEventArgs e) { KeyboardLink(e, Flag.Up); };
             Platform.Shown += delegate { Update(Updates.All); };
             Platform.FormClosed += delegate { RTimer.Enabled = false; SolteZa.Close(); };
         }
@@ -346,6 +348,22 @@ namespace RadTPro
             AddCommand("Feed", CommandType.Value | CommandType.Parameter, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Get) L.Value = myFeedVelocity; else if (F == Flag.Set) Registry.SetFloat(GCodeReg, "Feed", myFeedVelocity = (float)Math.Max(0, L.Value)); });
             AddCommand("Location", CommandType.PosValue, (L, F) => { if (F == Flag.Enabled) L.Enabled = L.Index >= 0; else if (F == Flag.Get && L.Index >= 0) L.Value = SolteZa.Location[L.Index]; });
             AddCommand("Block", CommandType.Value, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Get) L.Value = SolteZa.MainPath.BlockCount > 0 ? SolteZa.MainPath.BlockNumber : 0; else if (F == Flag.Set) RunFromHere((int)L.Value); });
+        }
+
+        /// <summary>
+        /// A key added under Machine\Keyboard runs its link in run mode: Down when pressed, Up
+        /// when released.
+        /// </summary>
+        void KeyboardLink(KeyEventArgs e, Flag F)
+        {
+            RegistryKey K = EditMode ? null : Machine.CreateSubKey("Keyboard").OpenSubKey(e.KeyCode.ToString(), true);
+            if (K == null || !Registry.GetBool(K, "Enabled", true)) return;
+            Link L = GetLink(K, "[function]");
+            if (L == null) return;
+            L.Enabled = false;
+            L.Command.Method(L, Flag.Enabled);
+            if (L.Enabled || F == Flag.Up) L.Command.Method(L, F);
+            e.Handled = true;
         }
 
         uint Pin(Link L)

@@ -54,6 +54,7 @@ namespace RadTPro.Tests
                 Element(T, "Element140", "Type", "Toggle", "Text", "Two", "Link", "Output 2", "Left", "7", "Top", "1", "Width", "2");
                 Element(T, "Element150", "Type", "Label", "Text", "Feed", "Link", "Feed", "Format", "0", "Left", "9", "Top", "1");
                 Element(M, "GCode\\M3", "Link", "Output 3");
+                Element(M, "Keyboard\\F2", "Link", "Output 4");
             });
         }
 
@@ -79,6 +80,8 @@ namespace RadTPro.Tests
             Assert.True(Lamp.SignalOn);
             ((CheckBox)Find("Two")).Checked = true;
             Assert.Equal(3u, Get<uint>(I, "Outputs"));
+            Call(I, "KeyboardLink", new KeyEventArgs(Keys.F2), Interface.Flag.Down);
+            Assert.Equal(11u, Get<uint>(I, "Outputs"));
             TextBox V = Controls(Interface.Platform).OfType<TextBox>().First();
             V.Text = "50";
             Call(I, "ValueKeyPress", V, new KeyPressEventArgs('\r'));
@@ -144,13 +147,17 @@ namespace RadTPro.Tests
                 Element(T, "Element110", "Type", "ToolPath", "Width", "6", "Height", "6");
                 Element(T, "Element120", "Type", "GCode", "Left", "7", "Width", "4", "Height", "6");
                 Element(T, "Element130", "Type", "ProgressBar", "Top", "7", "Width", "10");
+                Element(M, "GCode\\P", "Link", "Dwell");
             });
-            I.OpenFile(File("part.nc", "G0 X10 Y10\nG91\nG1 X5 F600\nG90\nG1 X30 Y20\nG4 P1\nG1 X0\n"));
+            I.OpenFile(File("part.nc", "G0 X10 Y10\nG91\nG1 X5 F600\nG90\nG1 X30 Y20\nG4 P1\nP2\nG1 X0\n"));
             JalreRio.ToolPath P = Interface.SolteZa.MainPath;
             Assert.Equal(30, P.Max[0], 3);
             Assert.Equal(0, P.Min[0], 3);
             ProgBar Bar = Controls(Interface.Platform).OfType<ProgBar>().First();
             Assert.Contains("DX:30", Bar.Text.Replace(" ", ""));
+            Call(I, "GCodeBox_GetInformation", P.BlockCount);
+            Assert.StartsWith("G90,G98,G54,", Bar.Text);
+            Assert.Contains(",P2", Bar.Text);
             GCodeBox G = Controls(Interface.Platform).OfType<GCodeBox>().First();
             Call(I, "GCodeBox_RunFromHere", 3);
             Assert.Equal(3, P.BlockNumber);
