@@ -116,6 +116,12 @@ namespace RadTPro
             h = RunFromHere;
 
             SetGCode();
+            foreach (string Key in Machine.CreateSubKey("Keyboard").GetSubKeyNames())
+            {
+                RegistryKey K = Machine.CreateSubKey("Keyboard").CreateSubKey(Key);
+                Registry.GetBool(K, "Enabled", true);
+                GetLink0(K, "[function]");
+            }
             SolteZa.MainPath.Traverse = Registry.GetFloat(GCodeReg, "Traverse", 50f, "[float+]");
             SetTable();
             SetDXF();
@@ -340,6 +346,7 @@ namespace RadTPro
             AddCommand("Password", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Down) OpenPasswordForm(); });
             AddCommand("EditMode", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Down) StartEditMode(); });
             AddCommand("Minimize", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Down) Platform.WindowState = FormWindowState.Minimized; });
+            AddCommand("RemoveUnused", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Down) RemoveUnused(Machine, true); });
             AddCommand("Exit", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Down) Platform.Close(); });
             AddCommand("Output", CommandType.OutPortPin | CommandType.Toggle | CommandType.Function, Output);
             AddCommand("Running", CommandType.Status | CommandType.Signal, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Get) L.Value = Running ? 1 : 0; });

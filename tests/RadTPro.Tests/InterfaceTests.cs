@@ -129,6 +129,10 @@ namespace RadTPro.Tests
                 F.Close();
             }, () => ElementMenu(I, Second(), "Properties"));
 
+            foreach (string Kind in new[] { "Toggle", "Check Box", "Value", "Signal", "Scroll", "Location", "G-Code", "Tool Path", "Progress Bar", "Setting Box" })
+                Menu(I, "Add " + Kind);
+            Assert.Equal(12, D.GetSubKeyNames().Count(n => n.ToLower().StartsWith("element")));
+            Assert.Equal(12, Controls(Interface.Platform).Count(c => c.Tag is RegistryKey));
             ElementMenu(I, Of("element110"), "Delete");
             Assert.Null(D.OpenSubKey("Element110"));
 
