@@ -916,7 +916,7 @@ namespace JalreRio
                 Traverse = minVelocity;
             if (this != myDriver.MainPath)
                 return;
-            myDriver.myStatus.Control &= ~Driver.Controls.Constructed;
+            myDriver.myStatus.Control &= ~Driver.ControlStatus.Constructed;
         }
         public void Clear() {
             if (BlockCount == 0)
@@ -1199,7 +1199,7 @@ namespace JalreRio
             } else
                 endBlock.Location = finalBlock.Location;
             if (this == myDriver.MainPath && BlockCount > 0)
-                myDriver.myStatus.Control |= Driver.Controls.Constructed;
+                myDriver.myStatus.Control |= Driver.ControlStatus.Constructed;
             Reset();
         }
         public int EstimateTime { get; private set; }
@@ -1211,8 +1211,8 @@ namespace JalreRio
         }
         /// <summary>
         /// Recomputes total and cutting length and the bounding boxes. Traverse endpoints go into
-        /// Max/Min, while feed moves and arcs go into WorkMax/WorkMin. The last block is skipped by
-        /// the loop bound. Both boxes always include the origin, since they start at 0.
+        /// Max/Min, while feed moves and arcs go into WorkMax/WorkMin, up to the last block. Both
+        /// boxes always include the origin, since they start at 0.
         /// </summary>
         public void Update() {
             Acc2 = Acc * 2f;
@@ -1223,7 +1223,7 @@ namespace JalreRio
                 WorkMin[index] = Min[index] = 0.0;
             }
             double lastLength = 0.0;
-            for (int blockIndex = 1; blockIndex < BlockCount; ++blockIndex) {
+            for (int blockIndex = 1; blockIndex <= BlockCount; ++blockIndex) {
                 ToolPath.Blocks block = BlockArray[blockIndex];
                 if (block.Length != lastLength) {
                     double length = block.Length - lastLength;
