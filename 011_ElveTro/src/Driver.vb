@@ -337,6 +337,7 @@ Public Class Driver
             Else
                 ' The chunk's speed is kept within its sub-block's own feed.
                 V = Math.Min(D.Velocity, CInt(P.Data(P.MajorIndex).Velocity))
+                V = Math.Max(MinIVelocity, Math.Min(MaxIVelocity - 1, V * XYZLimitingVelocity \ XYZMaxLimitingVelocityValue))
                 Send(P_QueueVelocity Or V, StepWord(P_QueueXStep, D.X), StepWord(P_QueueYStep, D.Y), StepWord(P_QueueZStep, D.Z), P_QueueLength Or D.Length)
             End If
         Loop
@@ -471,6 +472,9 @@ Public Class Driver
             XYZMaxLimitingVelocityValue = Value
         End Set
     End Property
+
+    ''' <summary>Feed override: chunk speeds run at this share of XYZMaxLimitingVelocity (007's navigator scroll).</summary>
+    Public Property XYZLimitingVelocity() As Integer = XYZMaxLimitingVelocityValue
 
     Public Property XYZStopAngle() As Single
         Get
