@@ -294,6 +294,8 @@ Partial Public Class DXFEditForm
     ''' </summary>
     Private Sub SetOS()
         If Not Ready Then Exit Sub
+        ' OK needs a checked stage.
+        OkButton.Enabled = Array.IndexOf(OChecked, True) >= 0
         MinX = Single.MaxValue : MinY = Single.MaxValue : MaxX = Single.MinValue : MaxY = Single.MinValue
         For i As Integer = 0 To DXF.Objects.Count - 1
             If Not OChecked(i) Then Continue For

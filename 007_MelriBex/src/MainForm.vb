@@ -458,11 +458,27 @@ Partial Public Class MainForm
         RPC.RunXYZ(ElveTro.Driver.RunDirectionFlags.Spindle)
     End Sub
 
+    ''' <summary>
+    ''' The change runs on a path of its own: the spindle stops (step 1), Z goes up to the top, and
+    ''' the change ends (step 8) by going back to where it started (SubPathStoped). At the top
+    ''' already, only the end is left.
+    ''' </summary>
     Private Sub ToolChanger_ToolChanging() Handles ToolChanger.ToolChanging
-        ' The change ends by going back to where it started (step 8).
         LastX = RPC.X : LastY = RPC.Y
         Report.Add("Tool Changing " & ToolChanger.CurrentTool & " > " & ToolChanger.NewTool, True)
         SubAction = SubActionFlag.ChangeTool
+        If RPC.Z = 0 Then
+            SetRouterPower(False)
+            SubPathStoped(ElveTro.Driver.RunStoppedFlags.Autochange, ToolChanging.Back)
+            Return
+        End If
+        Dim P As New ElveTro.Path
+        P.TraverseVelocity = TraverseVelocity
+        P.AddBlock()
+        P.Sleep(ToolChanging.SpindleOff)
+        P.LineXYZ(0, 0, -RPC.Z, True)
+        P.Sleep(ToolChanging.Back)
+        RPC.ActivePath = P
         RPC.RunXYZ(ElveTro.Driver.RunDirectionFlags.Spindle)
     End Sub
 
@@ -587,6 +603,15 @@ Partial Public Class MainForm
         Next
     End Sub
 
+    ''' <summary>A key of the remote key pad acts as the hot key set to its code (RemoteKey).</summary>
+    Private Sub RPC_RemoteKeyDown(ByVal Group As ElveTro.Driver.RemoteGroups, ByVal Code As Integer) Handles RPC.RemoteKeyDown
+        DoAction(RemoteKey(Code), True)
+    End Sub
+
+    Private Sub RPC_RemoteKeyUp(ByVal Group As ElveTro.Driver.RemoteGroups, ByVal Code As Integer) Handles RPC.RemoteKeyUp
+        DoAction(RemoteKey(Code), False)
+    End Sub
+
 #End Region
 
 
@@ -610,6 +635,8 @@ Partial Public Class MainForm
             Case "mnuHelp" : Menu = HelpCMS
             Case "mnuSetting" : Menu = SettingCMS
         End Select
+        ' Laid out first, so its height is known when it opens above the button.
+        Menu.PerformLayout()
         Menu.Show(Button, New Point(0, 0), ToolStripDropDownDirection.AboveRight)
     End Sub
 

@@ -242,6 +242,12 @@ Partial Public Class SystemSettingForm
         ChangeO_Click(Nothing, Nothing)
     End Sub
 
+    Private Sub CNCType_CheckedChanged(ByVal Value As Boolean) Handles Router.CheckedChanged, Cutter.CheckedChanged
+        ' Each CNC type shows its own page of settings.
+        RouterPanel.Visible = Router.Checked
+        CutterPanel.Visible = Cutter.Checked
+    End Sub
+
     Private Sub ImaginaryHome_CheckedChanged(ByVal Value As Boolean) Handles ImaginaryHome.CheckedChanged
         ' An imaginary home takes the present position, so there is no order nor velocity to go.
         HomeOrder.Enabled = Not Value

@@ -21,6 +21,20 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub DXFFileGoesThroughTheDXFEditor()
+        Dim F As MainForm = Main()
+        Dim Dxf As String = TempFile("part.dxf", String.Join(vbLf, "0", "SECTION", "2", "ENTITIES", "0", "LINE", "8", "0", "10", "0", "20", "0", "11", "50", "21", "0",
+                                                                "0", "LINE", "8", "0", "10", "50", "20", "0", "11", "50", "21", "30", "0", "ENDSEC", "0", "EOF"))
+        Later(Sub() F.LoadFile(Dxf))
+        Dim Editor As DXFEditForm = Dialog(Of DXFEditForm)(Sub(D) Return)
+        Wait(Function() Editor.OkButton.Enabled)
+        UI(Sub() Editor.OkButton.PerformClick())
+        Wait(Function() F.RPC.MainPath.Count > 3)
+        Assert.Equal(New SizeF(50, 30), Size(F))
+        UI(Sub() Assert.EndsWith("part.dxf", F.NavigatorGroup.Text))
+    End Sub
+
+    <Fact>
     Public Sub ClearEmptiesThePathAndTheList()
         Dim F As MainForm = Main()
         UI(Sub() F.LoadFile(TempFile("clear.nc", Square)))

@@ -17,6 +17,7 @@ Public Module Program
             IO.Directory.CreateDirectory(Home)
             Environment.SetEnvironmentVariable("FTD2XX_STUB_INPUTS", Inputs)
             Environment.SetEnvironmentVariable("FTD2XX_STUB_EEPROM", IO.Path.Combine(Home, "eeprom"))
+            Environment.SetEnvironmentVariable("FTD2XX_STUB_KEYS", IO.Path.Combine(Home, "keys"))
             SetInputs(&HFFFF)
             Dim Ready As New Threading.ManualResetEvent(False)
             Dim T As New Threading.Thread(Sub()

@@ -28,7 +28,8 @@ Public Class SettingsTests
         Wait(Function() Not Status.HotkeyEnabled)
         UI(Sub()
                Assert.Equal("False", MainModule.Setting.GetValue("HotkeyEnabled"))
-               Status.HotkeyEnabled = True
+               MainModule.Setting.SetValue("HotkeyEnabled", True)
+               F.RefreshHotkeySetting()
                MainModule.Setting.SetValue("XLength", XLength0)
                MainModule.Setting.SetValue("WorkVelocity", WorkVelocity0)
                RefreshSetting()
@@ -46,6 +47,24 @@ Public Class SettingsTests
         Dialog(Of RemoteKeyForm)(Sub(D) D.CButton.PerformClick())
         Wait(Function() "_GoHome".Equals(MainModule.Setting.GetValue("RF11")))
         UI(Sub() Assert.Equal("_GoHome", RemoteKey(RemoteF(0))))
+    End Sub
+
+    <Fact>
+    Public Sub HotKeyAndRemoteKeyRunTheirActions()
+        Dim F As MainForm = Main()
+        ' Ctrl+Right jogs X+ while held.
+        Dim X0 As Single = UI(Function() F.RPC.X)
+        Handle(F, "OnKeyDown", New KeyEventArgs(Keys.Right Or Keys.Control))
+        Wait(Function() F.RPC.X > X0 + 0.2)
+        Handle(F, "OnKeyUp", New KeyEventArgs(Keys.Right))
+        Wait(Function() F.RPC.XStatus = 0)
+        ' Key 10 of group A on the key pad is Go Home.
+        UI(Sub()
+               MainModule.Setting.SetValue("RemoteEnabled", True)
+               F.RefreshHotkeySetting()
+           End Sub)
+        IO.File.AppendAllText(IO.Path.Combine(Home, "keys"), (64 + 10) & " 0" & vbLf)
+        Wait(Function() Math.Abs(F.RPC.X) < 0.01)
     End Sub
 
     <Fact>
