@@ -472,11 +472,13 @@ Partial Public Class MainForm
 			MainPathViewer.SelectedBlock = Value
 			MainGCodeList.SelectedBlock = Value
 			MainGCodeList.Refresh()
+			SetPosition()
 			' Block 51 of 200 gives 100*50/200 = 25 percent.
 			Report.Progress(CInt(100 * (Value - 1) / RPC.XYZBlockCount))
 		End If
 	End Sub
 	Private Sub RPC_XYZStopped(ByVal Flag As RunStoppedFlags, ByVal Index As Integer) Handles RPC.XYZStopped
+		SetPosition()
 		If RPC.ActivePath Is RPC.MainPath Then
 			MainPathStoped(Flag, Index)
 		Else

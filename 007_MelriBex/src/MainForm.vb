@@ -935,6 +935,7 @@ Partial Public Class MainForm
             End If
         End If
         JogRRActiveZ = False
+        SetPosition()
         ' The tool touched the Z detector: its top, less the detector's thickness, is the work Z.
         If Status.ZDetecting AndAlso RPC.ZDetectorEnabled Then
             Status.ZDetecting = False
@@ -950,10 +951,12 @@ Partial Public Class MainForm
 
     Private Sub RPC_XHome(ByVal Flag As ElveTro.Driver.JogStoppedFlags) Handles RPC.XStopped
         ' Homing waits for each axis of the group to stop at its switch.
+        SetPosition()
         If Status.Home Then HomeAxisStopped("X")
     End Sub
 
     Private Sub RPC_YHome(ByVal Flag As ElveTro.Driver.JogStoppedFlags) Handles RPC.YStopped
+        SetPosition()
         If Status.Home Then HomeAxisStopped("Y")
     End Sub
 
