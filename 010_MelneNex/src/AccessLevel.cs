@@ -1,13 +1,15 @@
 namespace MelneNex
 {
     /// <summary>
-    /// Explicit values keep the numbers 0 to 3 that NodeType shares.
+    /// Explicit values keep the numbers that NodeType shares; Technician, between Readonly and
+    /// Admin, has no node type of its own.
     /// </summary>
     public enum AccessLevel
     {
         Everyone = 0,
         Readonly = 1,
-        Admin = 2,
-        God = 3
+        Technician = 2,
+        Admin = 3,
+        God = 4
     }
 }

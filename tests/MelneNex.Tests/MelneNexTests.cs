@@ -73,6 +73,26 @@ public class MelneNexTests
     }
 
     [Fact]
+    public void ParameterViewShowsNodesByAccessLevel()
+    {
+        Manager M = new Manager("settings", NewKey(), false);
+        M.AddNode(null, "service", NodeType.Admin);
+        M.AddNode(null, "locked", NodeType.Readonly);
+        M.AddKey(null, "Root", "Int", 1);
+        ParameterView V = new ParameterView { Manager = M };
+        Func<AccessLevel, string> Shown = L =>
+        {
+            V.Update(L);
+            return string.Join(",", V.TreeView.Nodes.Cast<TreeNode>().Select(N => N.Text));
+        };
+        // Readonly nodes always show (gray below their level); a Technician stays below Admin.
+        Assert.Equal("locked", Shown(AccessLevel.Everyone));
+        Assert.Equal("locked", Shown(AccessLevel.Technician));
+        Assert.Equal("locked,service", Shown(AccessLevel.Admin));
+        Assert.Equal("Root = 1,locked,service", Shown(AccessLevel.God));
+    }
+
+    [Fact]
     public void SelectMachinePicksAMachine()
     {
         RegistryKey Base = NewKey();

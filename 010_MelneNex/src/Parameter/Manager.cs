@@ -472,7 +472,7 @@ namespace MelneNex.Parameter
         /// <summary>
         /// Shows the children of the node at Path (null means Root). A segment that is not found
         /// leaves N null, and the next step then throws. Direct keys of that node are listed only
-        /// for AccessLevel values above 2, in gray with image 7.
+        /// for AccessLevel values above Admin, in gray with image 7.
         /// </summary>
         public void FillTreeView(string Path, TreeView TreeView, AccessLevel AccessLevel)
         {
@@ -484,7 +484,7 @@ namespace MelneNex.Parameter
             if (Path != null)
                 foreach (string Key in Path.Split('\\'))
                 N = FindNode(Key, N.Nodes);
-            if ((int)AccessLevel > 2)
+            if (AccessLevel > AccessLevel.Admin)
                 foreach (Key K in N.Keys)
                 {
                     int I = 7;

@@ -8,7 +8,7 @@ namespace MelneNex.Parameter
         Inherit = -1,
         Everyone,
         Readonly,
-        Admin,
+        Admin = 3,
         God
     }
 }
