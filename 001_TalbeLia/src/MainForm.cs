@@ -6,6 +6,7 @@ using System.Threading;
 using System.IO;
 using System.Drawing;
 using System.Globalization;
+using MelneNex.Controls;
 
 namespace TalbeLia
 {
@@ -34,16 +35,19 @@ namespace TalbeLia
         {
             GetIcon();
 
-            SelectMachine SM = new SelectMachine();
+            // The machines are the subkeys of Brineto.
+            SelectMachine SM = new SelectMachine(Brineto);
             if (SM.ShowDialog() != DialogResult.OK)
             {
                 Application.ExitThread();
                 return;
             }
+            Machine = SelectMachine.Machine;
+            Sys = Machine.CreateSubKey("System");
 
             // Machines with an "Axes" subkey keep each section in its own subkey; otherwise every
             // section reads from Sys itself.
-            if (Sys.GetSubKeyNames().Contains("Axes"))
+            if (Sys.GetSubKeyNames().Contains("Axes", StringComparer.OrdinalIgnoreCase))
             {
                 SysA = Sys.CreateSubKey("Axes");
                 SysI = Sys.CreateSubKey("InPorts");
@@ -122,7 +126,7 @@ namespace TalbeLia
 
         private void SetAxis()
         {
-            if ((SolteZa.Status.Control & JalreRio.Driver.ControlFlag.Enabled) == 0)
+            if ((SolteZa.Status.Control & JalreRio.Driver.ControlStatus.Enabled) == 0)
             {
                 SetEnabled(false);
                 return;
@@ -145,8 +149,8 @@ namespace TalbeLia
 
             // Jogging is allowed if PWM is on, or if Register() reports at least as many axes as
             // are enabled.
-            bool IsPossible = (SolteZa.Status.Control & JalreRio.Driver.ControlFlag.PWMOn) != 0 || (AxisCount > 0 & SolteZa.Register() >= AxisCount);
-            bool IsOnLine = ((SolteZa.Status.Control & JalreRio.Driver.ControlFlag.Enabled) > 0);
+            bool IsPossible = (SolteZa.Status.Control & JalreRio.Driver.ControlStatus.PWMOn) != 0 || (AxisCount > 0 & SolteZa.Register() >= AxisCount);
+            bool IsOnLine = ((SolteZa.Status.Control & JalreRio.Driver.ControlStatus.Enabled) > 0);
 
             SetEnabled(IsOnLine & IsPossible);
 
@@ -200,8 +204,8 @@ namespace TalbeLia
 
         private void AxisC_SelectedIndexChanged(object sender, EventArgs e)
         {
-            // The combo position is used directly as the index into SolteZa.Axes.
-            SAxis = SolteZa.Axes[AxisC.SelectedIndex];
+            // The combo lists the axes that are not coupled, in order.
+            SAxis = SolteZa.Axes.Where(A => !A.Coupled).ElementAt(AxisC.SelectedIndex);
             SReg = SysA.CreateSubKey("Axis" + (SAxis.Index + 1).ToString());
 
             CJogN.Text = SAxis.Name + " -";
@@ -236,6 +240,9 @@ namespace TalbeLia
 
         private void VelocityT_Validating(object sender, System.ComponentModel.CancelEventArgs e)
         {
+            if (SAxis == null)
+                return;
+
             ComboBox T = (ComboBox)sender;
             // Commas become points so either separator parses under the en-US culture. Unparsable
             // text leaves 0, which the limit then raises.
@@ -392,7 +399,7 @@ namespace TalbeLia
             for (N = 1; N <= 32; N++)
             {
                 Reg = SysO.OpenSubKey("OutPort" + N.ToString("00"));
-                if (GetBool(Reg, "Enabled", false))
+                if (Reg != null && GetBool(Reg, "Enabled", false))
                 {
                     S = GetStr(Reg, "Link", "").ToLower(Culture);
                     if (S == "readypin" | S == "brakepin")
@@ -454,7 +461,7 @@ namespace TalbeLia
             // Rejects a measured distance below one step, and the check below rejects a controller
             // move below one step, so the divisor in the formula is never zero. The button stays
             // disabled, having been disabled above.
-            if (dblFCL2 < SAxis.Step)
+            if (SAxis == null || dblFCL2 < SAxis.Step)
                 return;
 
             if (Math.Abs(FCFL - SAxis.Location) < SAxis.Step)
@@ -565,7 +572,7 @@ namespace TalbeLia
             Thread.Sleep(100);
             // If the controller is already enabled, the online refresh runs again with the new
             // code.
-            if ((SolteZa.Status.Control & JalreRio.Driver.ControlFlag.Enabled) > 0)
+            if ((SolteZa.Status.Control & JalreRio.Driver.ControlStatus.Enabled) > 0)
                 SolteZa_OnlineChanged(true);
         }
     }
