@@ -351,13 +351,13 @@ Public Class GCodeReader
         Select Case Group02
             Case Group02Codes.G17
                 R = CSng(Math.Sqrt((DI ^ 2) + (DJ ^ 2)))
-                If CW And ((DI * DY - DJ * DX) < 0) Then R = -R
+                If CW And ((DI * DY - DJ * DX) < 0) Or Not CW And ((DI * DY - DJ * DX) > 0) Then R = -R
             Case Group02Codes.G18
                 R = CSng(Math.Sqrt((DK ^ 2) + (DI ^ 2)))
-                If CW And ((DK * DX - DI * DZ) < 0) Then R = -R
+                If CW And ((DK * DX - DI * DZ) < 0) Or Not CW And ((DK * DX - DI * DZ) > 0) Then R = -R
             Case Group02Codes.G19
                 R = CSng(Math.Sqrt((DJ ^ 2) + (DK ^ 2)))
-                If CW And ((DJ * DZ - DK * DY) < 0) Then R = -R
+                If CW And ((DJ * DZ - DK * DY) < 0) Or Not CW And ((DJ * DZ - DK * DY) > 0) Then R = -R
         End Select
     End Sub
 #End Region

@@ -83,8 +83,8 @@ Public Class Path
             ' The centre is taken relative to the start point: the chord midpoint plus a
             ' perpendicular offset. The sign of R times Rotation picks which side the centre lies
             ' on, and so picks the short or the long arc.
-            Dim CX As Single = X * 0.5 - Angle2 * Rotation * Y / L
-            Dim CY As Single = Y * 0.5 + Angle2 * Rotation * X / L
+            Dim CX As Single = X * 0.5 + Angle2 * Rotation * Y / L
+            Dim CY As Single = Y * 0.5 - Angle2 * Rotation * X / L
             Angle1 = -CX / R
             If Math.Abs(Angle1) > 1 Then Angle1 = Math.Sign(Angle1)
             Angle1 = Math.Acos(Angle1)
@@ -95,8 +95,8 @@ Public Class Path
             If Math.Abs(Angle2) > 1 Then Angle2 = Math.Sign(Angle2)
             Angle2 = Math.Acos(Angle2)
             If Y - CY < 0 Then Angle2 = 2 * Math.PI - Angle2
-            If Rotation = Driver.RotationFlags.CW Then
-                ' Unwrap the end angle so a CW sweep is positive and a CCW sweep negative, never
+            If Rotation = Driver.RotationFlags.CCW Then
+                ' Unwrap the end angle so a CCW sweep is positive and a CW sweep negative, never
                 ' crossing zero.
                 If Angle2 < Angle1 Then Angle2 += 2 * Math.PI
                 IDirection = GetJVelocity(-Math.Sin(Angle1), Math.Cos(Angle1), 0)
@@ -151,7 +151,7 @@ Public Class Path
             Angle1 = Math.Acos(Angle1)
             If -J < 0 Then Angle1 = 2 * Math.PI - Angle1
             Dim IDirection As Integer
-            If Rotation = Driver.RotationFlags.CW Then IDirection = GetJVelocity(-Math.Sin(Angle1), Math.Cos(Angle1), 0) _
+            If Rotation = Driver.RotationFlags.CCW Then IDirection = GetJVelocity(-Math.Sin(Angle1), Math.Cos(Angle1), 0) _
             Else IDirection = GetJVelocity(Math.Sin(Angle1), -Math.Cos(Angle1), 0)
             Dim Angle2 As Single, TVValue As Integer = Math.Round(Math.Sqrt(R * 1048576000 / (XYZAccelerationValue * MainStep * PulseRateValue)))
             TVValue = Math.Min(TVValue, WVValueI)

@@ -43,6 +43,22 @@ Public Class PathTests
     End Sub
 
     <Fact>
+    Public Sub ArcsTurnTheWayTheirRotationSays()
+        ' Y is up: clockwise three quarters from (0,0) to (20,20) go about (0,20) through (-20,20)
+        ' and (0,40); counter-clockwise, about (20,0) through (20,-20) and (40,0).
+        Dim D As New Driver
+        Try
+            Dim P As Path = D.MainPath
+            P.AddBlock() : P.ArcXY(20, 20, 0, -20, Driver.RotationFlags.CW)
+            Assert.Equal(-20, P.MinX, 0) : Assert.Equal(40, P.MaxY, 0)
+            P.Clear() : P.AddBlock() : P.ArcXY(20, 20, 0, -20, Driver.RotationFlags.CCW)
+            Assert.Equal(-20, P.MinY, 0) : Assert.Equal(40, P.MaxX, 0)
+        Finally
+            D.Terminate()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TransformRotatesAboutTheCentre()
         Dim D As New Driver
         Try

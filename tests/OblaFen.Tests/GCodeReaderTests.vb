@@ -32,6 +32,12 @@ Public Class GCodeReaderTests
     End Sub
 
     <Fact>
+    Public Sub ReadArray_GivesArcsPastAHalfTurnANegativeRadius()
+        Reader.ReadArray({"G02 X20 Y20 I0 J20", "G03 X0 Y0 I-20 J0", "G02 X20 Y20 I20 J0"})
+        Assert.Equal({"Begin", "G02 20,20,0 0,20 R-20", "G03 -20,-20,0 -20,0 R-20", "G02 20,20,0 20,0 R20", "End"}, Log)
+    End Sub
+
+    <Fact>
     Public Sub ReadArray_ReportsDwellWorkOffsetsPlanesAndWords()
         Reader.ReadArray({"G04 P500", "G55", "G55 M3 S1200 F300 T2", "G18", "G18 G17"})
         ' Work offsets are reported on every occurrence, the plane only when it changes.
