@@ -11,14 +11,19 @@ public class DriverTests
     static bool BoardStarted;
 
     /// <summary>Opens a driver on the in-process board model ("sim"), over LAN to the board
-    /// stand-in (the code's 192.168.11.100 goes to 127.0.0.1 by the LANAddress setting) or over
-    /// USB to the FTD2XX stand-in's "Brineto PC-Pro".</summary>
+    /// stand-in (the code's 192.168.11.100 goes to a loopback address of this process's own by the
+    /// LANAddress setting, so no board of another test run on port 3000 answers) or over USB to
+    /// the FTD2XX stand-in's "Brineto PC-Pro".</summary>
     static Driver Online(string Link)
     {
         if (Link == "lan" && !BoardStarted)
         {
             BoardStarted = true;
-            new Thread(() => Board.Run("127.0.0.1", () => false)) { IsBackground = true }.Start();
+            int Id = System.Diagnostics.Process.GetCurrentProcess().Id;
+            string Address = "127." + (Id >> 16 & 255) + "." + (Id >> 8 & 255) + "." + (Id & 255);
+            ((System.Configuration.ApplicationSettingsBase)typeof(Driver).Assembly.GetType("JalreRio.Properties.Settings")
+                .GetProperty("Default").GetValue(null))["LANAddress"] = Address;
+            new Thread(() => Board.Run(Address, () => false)) { IsBackground = true }.Start();
         }
         var D = new Driver();
         var Up = new ManualResetEvent(false);

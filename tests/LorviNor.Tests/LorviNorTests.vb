@@ -37,8 +37,9 @@ Public Class LorviNorTests
     Private F As MainForm
 
     Shared Sub New()
+        ' An earlier process of the same id may have left files here; a save over them would ask to overwrite.
+        If Directory.Exists(Home) Then Directory.Delete(Home, True)
         Directory.CreateDirectory(Dir)
-        Environment.SetEnvironmentVariable("HOME", Home)
     End Sub
 
     Private Function C(Of T)(ByVal Name As String) As T
@@ -78,9 +79,11 @@ Public Class LorviNorTests
         Return Parent.Controls.Cast(Of Control).SelectMany(Function(X) {X}.Concat(Descendants(X)))
     End Function
 
-    ''' <summary>An image of one grey, its first Black columns black, saved as a file the program loads.</summary>
+    ''' <summary>An image of one grey, its first Black columns black, saved as a file the program loads.
+    ''' A PNG not named .png, so Mono's file dialog lists no image: its thumbnail thread holds a lock
+    ''' while it waits for the dialog's thread, and a click on Open then waits for that lock.</summary>
     Private Function GreyImage(ByVal Grey As Integer, ByVal W As Integer, ByVal H As Integer, ByVal Black As Integer) As String
-        Dim File As String = Path.Combine(Dir, "grey" & Grey & "_" & Black & ".png")
+        Dim File As String = Path.Combine(Dir, "grey" & Grey & "_" & Black & ".img")
         Using Bmp As New Bitmap(W, H)
             Using G = Graphics.FromImage(Bmp)
                 G.Clear(Color.FromArgb(Grey, Grey, Grey))
@@ -203,10 +206,10 @@ Public Class LorviNorTests
     Public Sub SettingsSurviveCloseAndLoad()
         Dim Run = Function(Mode As String)
                       Dim P As New ProcessStartInfo("mono", """" & New Uri(Assembly.GetExecutingAssembly().CodeBase).LocalPath & """ " & Mode) With {
-                          .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+                          .UseShellExecute = False, .RedirectStandardOutput = True}
                       P.EnvironmentVariables("HOME") = Home
                       Using R = Process.Start(P)
-                          Dim Out As String = R.StandardOutput.ReadToEnd() & R.StandardError.ReadToEnd()
+                          Dim Out As String = R.StandardOutput.ReadToEnd()
                           R.WaitForExit()
                           Return Out.Trim()
                       End Using

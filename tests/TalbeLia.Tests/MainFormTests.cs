@@ -30,11 +30,13 @@ public class Calibrator
         Axis(Sys, 3, "Name", "y", "Step", "0.02");
         Out(Sys, 1, "ReadyPin");
         Out(Sys, 3, "BrakePin");
-        // The link on 127.0.0.2, apart from the JalreRio tests' on 127.0.0.1, which may run at the same time.
+        // The link on a loopback address of this process's own, apart from any other test run's board on port 3000.
         var Settings = (System.Configuration.ApplicationSettingsBase)typeof(JalreRio.Driver).Assembly
             .GetType("JalreRio.Properties.Settings").GetProperty("Default").GetValue(null);
-        Settings["LANAddress"] = "127.0.0.2";
-        new Thread(() => Board.Run("127.0.0.2", () => false)) { IsBackground = true }.Start();
+        int Id = System.Diagnostics.Process.GetCurrentProcess().Id;
+        string Address = "127." + (Id >> 16 & 255) + "." + (Id >> 8 & 255) + "." + (Id & 255);
+        Settings["LANAddress"] = Address;
+        new Thread(() => Board.Run(Address, () => false)) { IsBackground = true }.Start();
 
         // The window runs on a thread of its own; message boxes are read and closed as they come.
         var Window = new Thread(() =>
