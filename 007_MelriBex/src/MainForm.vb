@@ -910,7 +910,7 @@ Partial Public Class MainForm
                     RPC.ZJogVelocity = Velocity : RPC.JogZ(Direction, Length)
             End Select
         Next
-        If JogContinuous Then Status.Jog = True
+        If JogContinuous Then Status.Jog = True : CheckControlsEnabled(Me)
     End Sub
 
     Private Sub JogStop(ByVal Name As String)
@@ -919,6 +919,7 @@ Partial Public Class MainForm
         If Name.Contains("Y") Then RPC.StopY(True)
         If Name.Contains("Z") Then RPC.StopZ(True)
         Status.Jog = False
+        CheckControlsEnabled(Me)
         SetPosition()
     End Sub
 

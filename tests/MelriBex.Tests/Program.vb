@@ -29,7 +29,7 @@ Public Module Program
             T.IsBackground = True
             T.SetApartmentState(Threading.ApartmentState.STA)
             T.Start()
-            Ready.WaitOne()
+            If Not Ready.WaitOne(30000) Then Assert.Fail("no window for the program's thread in 30 s")
             UI(Sub() Global.MelriBex.My.MyProject.Forms.MainForm.Show())
             Wait(Function() Status.Online)
         End If

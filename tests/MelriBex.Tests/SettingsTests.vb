@@ -55,7 +55,8 @@ Public Class SettingsTests
         ' Ctrl+Right jogs X+ while held.
         Dim X0 As Single = UI(Function() F.RPC.X)
         Handle(F, "OnKeyDown", New KeyEventArgs(Keys.Right Or Keys.Control))
-        Wait(Function() F.RPC.X > X0 + 0.2)
+        ' Go Home is off while the jog runs and on again when it stops.
+        Wait(Function() F.RPC.X > X0 + 0.2 AndAlso Not F.GoHome.Enabled)
         Handle(F, "OnKeyUp", New KeyEventArgs(Keys.Right))
         Wait(Function() F.RPC.XStatus = 0)
         ' Key 10 of group A on the key pad is Go Home.
