@@ -1,10 +1,7 @@
 using System;
 using System.Collections.Generic;
-using System.Runtime.CompilerServices;
 using System.Threading;
 using System.Windows.Forms;
-
-[assembly: InternalsVisibleTo("JalreRio.Tests")]
 
 namespace JalreRio {
     /// <summary>

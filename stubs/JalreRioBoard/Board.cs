@@ -18,35 +18,35 @@ public static class Board
 
     public static void Main(string[] args)
     {
-        Run(args.Length > 0 ? args[0] : "127.0.0.1", () => false);
+        Run(args.Length > 0 ? args[0] : "127.0.0.1");
     }
 
-    /// <summary>Connects again whenever the PC drops the link, until Stop says so.</summary>
-    public static void Run(string Host, Func<bool> Stop)
+    /// <summary>Connects again whenever the PC drops the link.</summary>
+    public static void Run(string Host)
     {
         for (int i = 0; i < Flash.Length; i++) Flash[i] = new byte[12];
-        while (!Stop())
+        while (true)
         {
             try
             {
                 using (var S = new Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp))
                 {
                     S.Connect(Host, 3000);
-                    Serve(S, Stop);
+                    Serve(S);
                 }
             }
             catch (SocketException) { Thread.Sleep(200); }
         }
     }
 
-    static void Serve(Socket S, Func<bool> Stop)
+    static void Serve(Socket S)
     {
         var Model = new Simulator();
         Model.Open("");
         Model.Write(new byte[] { 127, 128 }, 2);
         byte[] Frame = new byte[64], O = new byte[128], Rx = new byte[4096];
         int Odd = -1;
-        while (!Stop())
+        while (true)
         {
             // One frame each 20 ms: the model replays up to 40 steps and fills the inputs.
             Model.Read(Frame, 64);

@@ -23,7 +23,7 @@ public class DriverTests
             string Address = "127." + (Id >> 16 & 255) + "." + (Id >> 8 & 255) + "." + (Id & 255);
             ((System.Configuration.ApplicationSettingsBase)typeof(Driver).Assembly.GetType("JalreRio.Properties.Settings")
                 .GetProperty("Default").GetValue(null))["LANAddress"] = Address;
-            new Thread(() => Board.Run(Address, () => false)) { IsBackground = true }.Start();
+            new Thread(() => Board.Run(Address)) { IsBackground = true }.Start();
         }
         var D = new Driver();
         var Up = new ManualResetEvent(false);
@@ -95,7 +95,7 @@ public class DriverTests
         Assert.NotEqual(0, (int)(D.Status.Control & Driver.ControlStatus.Constructed));
         int[] P0 = (int[])Simulator.Controller.Pulse.Clone();
 
-        P.SetRun(Driver.PathDirections.Forward);
+        D.Run(Driver.PathDirections.Forward);
         Wait(() => (D.Status.Control & Driver.ControlStatus.Working) != 0);
         Wait(() => D.Status.Run == Driver.AxisFlag.None);
         Assert.Equal(new double[] { 0, 2, 0.5 }, D.Location);

@@ -36,7 +36,7 @@ public class Calibrator
         int Id = System.Diagnostics.Process.GetCurrentProcess().Id;
         string Address = "127." + (Id >> 16 & 255) + "." + (Id >> 8 & 255) + "." + (Id & 255);
         Settings["LANAddress"] = Address;
-        new Thread(() => Board.Run(Address, () => false)) { IsBackground = true }.Start();
+        new Thread(() => Board.Run(Address)) { IsBackground = true }.Start();
 
         // The window runs on a thread of its own; message boxes are read and closed as they come.
         var Window = new Thread(() =>
