@@ -294,14 +294,12 @@ namespace RadTPro
             Command C = StaticCommand.FirstOrDefault(c => string.Equals(c.Name, S[0], StringComparison.OrdinalIgnoreCase));
             if (C == null) return null;
             Link L = new Link(C);
-            L.Type = C.Type;
             L.Args = S.Skip(1).ToArray();
             if (L.Args.Length > 0)
             {
                 int.TryParse(L.Args[0], out L.Arg);
                 string A = L.Args[0].TrimEnd('+', '-');
                 L.Index = GetAxisIndex(A);
-                L.PIndex = GetPAxisIndex(A);
                 L.Temp = L.Args[0].EndsWith("-") ? -1 : 1;
             }
             return L;
@@ -320,7 +318,7 @@ namespace RadTPro
 
         void AddCommand(string Name, CommandType Type, Method Method)
         {
-            StaticCommand.Add(new Command { Name = Name, Type = Type, Method = Method, Life = CommandLife.Moment });
+            StaticCommand.Add(new Command { Name = Name, Type = Type, Method = Method });
         }
         #endregion
 
@@ -339,13 +337,10 @@ namespace RadTPro
             AddCommand("Stop", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Down) StopRun(); });
             AddCommand("Reset", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Down) RunFromHere(1); });
             AddCommand("Jog", CommandType.Function, Jog);
-            AddCommand("Zero", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Down) Zero(L); });
             AddCommand("ChangeReference", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Down) SetReference((int)L.Value); });
-            AddCommand("Dwell", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Down && !double.IsNaN(L.Value)) System.Threading.Thread.Sleep((int)(Math.Min(L.Value, 60) * 1000)); });
             AddCommand("OpenSetting", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Down) OpenSetting(); });
             AddCommand("Password", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Down) OpenPasswordForm(); });
             AddCommand("EditMode", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Down) StartEditMode(); });
-            AddCommand("Minimize", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Down) Platform.WindowState = FormWindowState.Minimized; });
             AddCommand("RemoveUnused", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Down) RemoveUnused(Machine, true); });
             AddCommand("Exit", CommandType.Function, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Down) Platform.Close(); });
             AddCommand("Output", CommandType.OutPortPin | CommandType.Toggle | CommandType.Function, Output);
@@ -353,8 +348,6 @@ namespace RadTPro
             AddCommand("Online", CommandType.Status | CommandType.Signal, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Get) L.Value = Online ? 1 : 0; });
             AddCommand("Velocity", CommandType.Value | CommandType.Parameter, (L, F) => { if (F == Flag.Enabled) L.Enabled = true; else if (F == Flag.Get) L.Value = Math.Round(SolteZa.VelocityFactor * 100); else if (F == Flag.Set) SolteZa.VelocityFactor = (float)(Math.Max(0, Math.Min(100, L.Value)) / 100); });
             AddCommand("Feed", CommandType.Value | CommandType.Parameter, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Get) L.Value = myFeedVelocity; else if (F == Flag.Set) Registry.SetFloat(GCodeReg, "Feed", myFeedVelocity = (float)Math.Max(0, L.Value)); });
-            AddCommand("Location", CommandType.PosValue, (L, F) => { if (F == Flag.Enabled) L.Enabled = L.Index >= 0; else if (F == Flag.Get && L.Index >= 0) L.Value = SolteZa.Location[L.Index]; });
-            AddCommand("Block", CommandType.Value, (L, F) => { if (F == Flag.Enabled) L.Enabled = !Running; else if (F == Flag.Get) L.Value = SolteZa.MainPath.BlockCount > 0 ? SolteZa.MainPath.BlockNumber : 0; else if (F == Flag.Set) RunFromHere((int)L.Value); });
         }
 
         /// <summary>
@@ -414,18 +407,6 @@ namespace RadTPro
                     if (L.Index >= 0) SolteZa.Stop(L.Index);
                     break;
             }
-        }
-
-        /// <summary>
-        /// "Zero X": the axis's current location becomes the origin of the current reference.
-        /// </summary>
-        void Zero(Link L)
-        {
-            if (L.PIndex < 0) return;
-            RegistryKey Ref = Machine.CreateSubKey("References").CreateSubKey("G" + CurrentReference);
-            Registry.SetDbl(Ref, SolteZa.MainPath.Axes[L.PIndex].Name, SolteZa.Location[SolteZa.MainPath.Axes[L.PIndex].Index]);
-            SetReference(CurrentReference);
-            if (ToolPathBox != null) ToolPathBox.Reference();
         }
 
         /// <summary>

@@ -151,7 +151,7 @@ namespace RadTPro.Tests
                 Element(T, "Element110", "Type", "ToolPath", "Width", "6", "Height", "6");
                 Element(T, "Element120", "Type", "GCode", "Left", "7", "Width", "4", "Height", "6");
                 Element(T, "Element130", "Type", "ProgressBar", "Top", "7", "Width", "10");
-                Element(M, "GCode\\P", "Link", "Dwell");
+                Element(M, "GCode\\P", "Link", "Output 5");
             });
             I.OpenFile(File("part.nc", "G0 X10 Y10\nG91\nG1 X5 F600\nG90\nG1 X30 Y20\nG4 P1\nP2\nG1 X0\n"));
             JalreRio.ToolPath P = Interface.SolteZa.MainPath;
