@@ -596,9 +596,8 @@ namespace RadTPro
                 ReadExtensions(Ext);
                 RadGC.Open(File);
             }
-            foreach (Tabs T in Tab.Concat(new Tabs[] { ActiveTab0 }))
-                if (T != null && T.GCodeBox != null) T.GCodeBox.Initialize();
-            if (ToolPathBox.Parent != null) ToolPathBox.Invalidate();
+            GCodeBox.Initialize();
+            ToolPathBox.Invalidate();
         }
 
         /// <summary>
