@@ -129,6 +129,8 @@ namespace RadTPro
             SetDisplay();
             RTimer.Interval = 100;
             RTimer.Tick += RTimer_Tick;
+            // Runs also without tabs, for the elements on the form itself.
+            RTimer.Enabled = true;
             if (EditMode) InitEditMode();
             SetActiveTab(0);
             ToolPathBox.ViewType = Registry.GetStr(ToolPath, "View", "X,Y", "[view]");
@@ -547,13 +549,12 @@ namespace RadTPro
                 }
                 if ((What & (Updates.Value | Updates.Signal)) != 0 && !(C is Button))
                 {
-                    double Old = L.Value;
                     L.Command.Method(L, Flag.Get);
                     if (C is Signal) ((Signal)C).SignalOn = L.Value != 0;
                     else if (C is CheckBox) ((CheckBox)C).Checked = L.Value != 0;
                     else if (C is VerticalScrollBar) ((VerticalScrollBar)C).Value = L.Value;
                     else if (C is TextBox) { if (!C.Focused) C.Text = Math.Round(L.Value, L.Precision).ToString(Registry.Culture); }
-                    else if (C is Label && L.Value != Old) C.Text = L.Text + " " + L.Value.ToString(L.Format, Registry.Culture);
+                    else if (C is Label) C.Text = L.Text + " " + L.Value.ToString(L.Format, Registry.Culture);
                 }
             }
             foreach (Control c in C.Controls) Update(c, What);

@@ -222,6 +222,22 @@ namespace RadTPro.Tests
         }
 
         [Fact]
+        public void ElementsOnTheFormFollowTheirLinksWithoutTabs()
+        {
+            Interface I = Start(M =>
+            {
+                Element(M, "Display\\Element110", "Type", "Signal", "Text", "Lamp", "Link", "Output 1", "Width", "2");
+                Element(M, "Display\\Element120", "Type", "Label", "Text", "Run", "Link", "Running", "Format", "0", "Top", "2");
+                Element(M, "Keyboard\\F2", "Link", "Output 1");
+            });
+            Call(I, "KeyboardLink", new KeyEventArgs(Keys.F2), Interface.Flag.Down);
+            Signal Lamp = (Signal)Find("Lamp");
+            for (int i = 0; i < 50 && !Lamp.SignalOn; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(20); }
+            Assert.True(Lamp.SignalOn);
+            Assert.Contains(Controls(Interface.Platform), c => c is Label && c.Text == "Run 0");
+        }
+
+        [Fact]
         public void RemoveUnusedKeepsOnlyKnownSettings()
         {
             Interface I = Prepared();
