@@ -77,10 +77,8 @@ namespace RadTPro
             BrinetoLength = Brineto.Name.Length;
             MachineReg = Machine = Brineto.CreateSubKey("Machine");
             StaticSystems = Systems = Machine.CreateSubKey("System");
-            SysA = Systems.CreateSubKey("Axes");
-            SysAN = Systems.CreateSubKey("Analogs");
-            SysI = Systems.CreateSubKey("InPorts");
-            SysO = Systems.CreateSubKey("OutPorts");
+            // The old layout holds Axis1..Axis6 right under System; RemoveUnused moves them into Axes.
+            SysA = Systems.OpenSubKey("Axis1") != null ? Systems : Systems.CreateSubKey("Axes");
             for (int i = 0; i < 6; i++) SystemAxis[i] = SysA.CreateSubKey("Axis" + (i + 1));
             ToolPath = Systems.CreateSubKey("ToolPath");
             GCodeReg = Machine.CreateSubKey("GCode");

@@ -238,6 +238,17 @@ namespace RadTPro.Tests
         }
 
         [Fact]
+        public void RemoveUnusedMovesTheOldFlatAxes()
+        {
+            Interface I = Start(M => Element(M, "System\\Axis1", "Name", "X", "Step", "0.005"));
+            Assert.Equal(0.005, Interface.SolteZa.Axes[0].Step, 6);
+            I.RemoveUnused(Interface.MachineReg, true);
+            Assert.Null(Interface.StaticSystems.OpenSubKey("Axis1"));
+            Assert.Equal("0.005", Interface.StaticSystems.OpenSubKey("Axes\\Axis1").GetValue("Step"));
+            Assert.Equal("0.005", Interface.SystemAxis[0].GetValue("Step"));
+        }
+
+        [Fact]
         public void RemoveUnusedKeepsOnlyKnownSettings()
         {
             Interface I = Prepared();
