@@ -151,7 +151,7 @@ namespace RadTPro.Tests
                 Element(T, "Element110", "Type", "ToolPath", "Width", "6", "Height", "6");
                 Element(T, "Element120", "Type", "GCode", "Left", "7", "Width", "4", "Height", "6");
                 Element(T, "Element130", "Type", "ProgressBar", "Top", "7", "Width", "10");
-                Element(M, "GCode\\P", "Link", "Dwell");
+                Element(M, "GCode\\P", "Link", "Output 5");
             });
             I.OpenFile(File("part.nc", "G0 X10 Y10\nG91\nG1 X5 F600\nG90\nG1 X30 Y20\nG4 P1\nP2\nG1 X0\n"));
             JalreRio.ToolPath P = Interface.SolteZa.MainPath;
@@ -219,6 +219,33 @@ namespace RadTPro.Tests
             }, () => I.ActiveTab = 0);
             Assert.True(Interface.Admin);
             Assert.True(Find("Out").Parent.Enabled);
+        }
+
+        [Fact]
+        public void ElementsOnTheFormFollowTheirLinksWithoutTabs()
+        {
+            Interface I = Start(M =>
+            {
+                Element(M, "Display\\Element110", "Type", "Signal", "Text", "Lamp", "Link", "Output 1", "Width", "2");
+                Element(M, "Display\\Element120", "Type", "Label", "Text", "Run", "Link", "Running", "Format", "0", "Top", "2");
+                Element(M, "Keyboard\\F2", "Link", "Output 1");
+            });
+            Call(I, "KeyboardLink", new KeyEventArgs(Keys.F2), Interface.Flag.Down);
+            Signal Lamp = (Signal)Find("Lamp");
+            for (int i = 0; i < 50 && !Lamp.SignalOn; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(20); }
+            Assert.True(Lamp.SignalOn);
+            Assert.Contains(Controls(Interface.Platform), c => c is Label && c.Text == "Run 0");
+        }
+
+        [Fact]
+        public void RemoveUnusedMovesTheOldFlatAxes()
+        {
+            Interface I = Start(M => Element(M, "System\\Axis1", "Name", "X", "Step", "0.005"));
+            Assert.Equal(0.005, Interface.SolteZa.Axes[0].Step, 6);
+            I.RemoveUnused(Interface.MachineReg, true);
+            Assert.Null(Interface.StaticSystems.OpenSubKey("Axis1"));
+            Assert.Equal("0.005", Interface.StaticSystems.OpenSubKey("Axes\\Axis1").GetValue("Step"));
+            Assert.Equal("0.005", Interface.SystemAxis[0].GetValue("Step"));
         }
 
         [Fact]
