@@ -126,6 +126,7 @@ Public Class Driver
     Private XValue As Integer, YValue As Integer, ZValue As Integer
     Private XYZStatusValue As Integer, XStatusValue As Integer, YStatusValue As Integer, ZStatusValue As Integer
     Private XYZRunDirectionValue As RunDirectionFlags = RunDirectionFlags.Forward
+    Private XYZLimitingVelocityValue As Integer = XYZMaxLimitingVelocityValue
     Private SendDone As Boolean, SleepIndex As Integer
     Private XJogVelocityValue As Single, YJogVelocityValue As Single, ZJogVelocityValue As Single
     Private XHomePinValue As Pins, YHomePinValue As Pins, ZHomePinValue As Pins
@@ -177,7 +178,7 @@ Public Class Driver
             If FT_Initialize(OpenAs) AndAlso OnLine() Then
                 RecordIndex = 0
                 ResetDevice()
-                Send(P_PulseRate Or (PulseRateValue \ 100), P_XYAcceleration Or (XYZAccelerationValue And &H3FF))
+                Send(P_PulseRate Or (PulseRateValue \ 100), P_XYAcceleration Or (XYZAccelerationValue And &H3FF), P_XYZVelocity Or XYZLimitingVelocityI)
                 Send(P_XVelocity Or VelocityIndex(XJogVelocityValue), P_YVelocity Or VelocityIndex(YJogVelocityValue), P_ZVelocity Or VelocityIndex(ZJogVelocityValue))
                 Send(P_XHomePin Or XHomePinValue, P_YHomePin Or YHomePinValue, P_ZHomePin Or ZHomePinValue)
                 Send(P_ServoOn Or ServoValue, P_OutPort1 Or (OutPortValue And &H1FF), P_DA Or (DAValue And &H3FF))
@@ -337,7 +338,7 @@ Public Class Driver
             Else
                 ' The chunk's speed is kept within its sub-block's own feed.
                 V = Math.Min(D.Velocity, CInt(P.Data(P.MajorIndex).Velocity))
-                V = Math.Max(MinIVelocity, Math.Min(MaxIVelocity - 1, V * XYZLimitingVelocity \ XYZMaxLimitingVelocityValue))
+                V = Math.Max(MinIVelocity, Math.Min(MaxIVelocity - 1, V))
                 Send(P_QueueVelocity Or V, StepWord(P_QueueXStep, D.X), StepWord(P_QueueYStep, D.Y), StepWord(P_QueueZStep, D.Z), P_QueueLength Or D.Length)
             End If
         Loop
@@ -469,12 +470,28 @@ Public Class Driver
             Return XYZMaxLimitingVelocityValue
         End Get
         Set(ByVal Value As Integer)
-            XYZMaxLimitingVelocityValue = Value
+            XYZMaxLimitingVelocityValue = Value : SendLimitingVelocity()
         End Set
     End Property
 
-    ''' <summary>Feed override: chunk speeds run at this share of XYZMaxLimitingVelocity (007's navigator scroll).</summary>
-    Public Property XYZLimitingVelocity() As Integer = XYZMaxLimitingVelocityValue
+    ''' <summary>Feed override (007's navigator scroll): the path runs at this share of XYZMaxLimitingVelocity.</summary>
+    Public Property XYZLimitingVelocity() As Integer
+        Get
+            Return XYZLimitingVelocityValue
+        End Get
+        Set(ByVal Value As Integer)
+            XYZLimitingVelocityValue = Value : SendLimitingVelocity()
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The controller runs the queued speeds at (XYZLimitingVelocityI + 1) / 1024 of themselves from
+    ''' now on; Path.GetL cuts the chunks to it.
+    ''' </summary>
+    Private Sub SendLimitingVelocity()
+        XYZLimitingVelocityI = Math.Max(0, Math.Min(&H3FF, XYZLimitingVelocityValue * MaxIVelocity \ XYZMaxLimitingVelocityValue))
+        Send(P_XYZVelocity Or XYZLimitingVelocityI)
+    End Sub
 
     Public Property XYZStopAngle() As Single
         Get

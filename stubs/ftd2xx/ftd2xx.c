@@ -54,9 +54,10 @@ static void put(Device *d, const unsigned char *bytes, int n)
  * P_N is an immediate command: its code in the high bits, a value in the low ones, and for some
  * codes data words after it. Queue words stay below P_N: velocity, X/Y/Z steps (P_StepMinus is
  * the sign), and the length, which ends a chunk. The chunks run one after another at
- * pulse rate * velocity / 1024 length units a second.
+ * pulse rate * velocity / 1024 length units a second, times (limit + 1) / 1024 of P_XYZVelocity.
  * To the PC: 4-byte records: SE code, information number, 16-bit value. */
 #define P_N 0x8000
+#define P_XYZVelocity 0x9000
 #define P_XVelocity 0x9400
 #define P_JogX 0xB400
 #define P_PulseRate 0xD000
@@ -93,7 +94,7 @@ static struct {
     Chunk building, queue[QUEUE], run;
     int head, count, running, stopping, done, last_velocity;
     double fraction;
-    int pulse_rate, jog[4], jog_direction[4], jog_velocity[4];
+    int pulse_rate, limit, jog[4], jog_direction[4], jog_velocity[4];
     double jog_fraction[4];
     int out1, da, servo, alarm, alarm_input, inputs, power, micro;
     double since_inputs;
@@ -148,6 +149,7 @@ static void pc_reset(Device *d)
 {
     memset(&pc, 0, sizeof pc);
     pc.pulse_rate = 10000;
+    pc.limit = 0x3FF;
     if (!eeprom_loaded++) pc_memory(0);
 }
 
@@ -179,6 +181,8 @@ static void pc_command(Device *d, int w, int *args)
     } else if ((axis = jog_axis(w, P_JogX))) {
         pc.jog[axis] = args[0] | args[1] << 16;
         pc.jog_direction[axis] = (w & 1) ? -1 : 1;
+    } else if ((w & 0xFC00) == P_XYZVelocity) {
+        pc.limit = value;
     } else if ((axis = jog_axis(w, P_XVelocity))) {
         pc.jog_velocity[axis] = value;
     } else if ((w & 0xFC00) == P_PulseRate) {
@@ -255,7 +259,7 @@ static void pc_tick(Device *d, double seconds)
             pc.running = 1; pc.done = 0;
         }
         double velocity = (pc.last_velocity + pc.run.velocity) / 2.0;
-        double rate = pc.pulse_rate * (velocity < 1 ? 1 : velocity) / 1024.0;
+        double rate = pc.pulse_rate * (velocity < 1 ? 1 : velocity) / 1024.0 * (pc.limit + 1) / 1024.0;
         double need = (pc.run.length - pc.done - pc.fraction) / rate;
         if (need <= budget) {
             ticks += pc.run.length - pc.done;

@@ -146,6 +146,21 @@ Public Class DriverTests
     End Sub
 
     <Fact>
+    Public Sub FeedOverrideSlowsARunningPathAtOnce()
+        Dim P As Path = D.MainPath
+        P.AddBlock() : P.LineXYZ(200, 0, 0, False) : P.EndOfPath()
+        D.RunXYZ(Driver.RunDirectionFlags.Forward)
+        Assert.True(Wait(Function() D.X > 5))
+        ' Full speed is 100 mm/s; at a tenth, 0.3 s give 3 mm.
+        D.XYZLimitingVelocity = 10
+        Threading.Thread.Sleep(100) : Application.DoEvents()
+        Dim X As Single = D.X
+        Threading.Thread.Sleep(300) : Application.DoEvents()
+        Assert.InRange(D.X - X, 0.5, 6)
+        D.StopXYZ(True)
+    End Sub
+
+    <Fact>
     Public Sub WritesOutputsAndReadsInputs()
         D.OutPortPins(0, 5)
         D.OutPortPin(Driver.Pins.Out1) = False
