@@ -907,7 +907,6 @@ Public Class Driver
             RemoteEnabledValue = Value
             FT_USBClose(DeviceType.Remote)
             If Value Then
-                RemoteIsPro = False
                 If Not FT_Initialize(DeviceType.RemotePro) Then FT_Initialize(DeviceType.Remote)
             End If
         End Set
