@@ -524,7 +524,7 @@ Public Class Driver
     End Property
 
     Private Function VelocityIndex(ByVal Velocity As Single) As Integer
-        Return Math.Max(MinIVelocity, Math.Min(MaxIVelocity - 1, CInt(Math.Round(MaxIVelocity * Velocity / XYZMaxVelocityValue))))
+        Return Math.Max(MinIVelocity, Math.Min(MaxIVelocity - 1, MainPathValue.CIV(Velocity)))
     End Function
 #End Region
 
