@@ -30,12 +30,6 @@ Public Class Reporter
         Refresh()
     End Sub
 
-    Public ReadOnly Property ProgressPercent() As Integer
-        Get
-            Return ProgressValue
-        End Get
-    End Property
-
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         Dim BarHeight As Integer = Height \ 5
         e.Graphics.FillRectangle(SystemBrushes.Highlight, 0, Height - BarHeight, CInt(Width * ProgressValue / 100), BarHeight)

@@ -14,7 +14,6 @@ Public Class ViewPosition
         ' Repaints only on a change, since the poll sets it again and again.
         If Position(0) = X AndAlso Position(1) = Y AndAlso Position(2) = Z Then Return
         Position(0) = X : Position(1) = Y : Position(2) = Z
-        Text = "X" & Format(X, "0.000") & " Y" & Format(Y, "0.000") & " Z" & Format(Z, "0.000")
         Invalidate()
     End Sub
 
