@@ -196,6 +196,9 @@ Partial Public Class MainForm
         End If
         ' This is cleared on every stop, so each activation is handled by one stop event.
         JogRRActiveX = False
+        SetPosition()
+        ' Homing waits for each axis of the group to stop at its switch.
+        If Status.Home Then HomeAxisStopped("X")
     End Sub
 
     Private Sub RPC_YStopped(ByVal Flag As ElveTro.Driver.JogStoppedFlags) Handles RPC.YStopped
@@ -212,6 +215,8 @@ Partial Public Class MainForm
             End If
         End If
         JogRRActiveY = False
+        SetPosition()
+        If Status.Home Then HomeAxisStopped("Y")
     End Sub
 
     Private Sub EditEditGCode_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles EditEditGCode.Click

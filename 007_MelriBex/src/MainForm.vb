@@ -946,17 +946,6 @@ Partial Public Class MainForm
         If Status.Home Then HomeAxisStopped("Z")
     End Sub
 
-    Private Sub RPC_XHome(ByVal Flag As ElveTro.Driver.JogStoppedFlags) Handles RPC.XStopped
-        ' Homing waits for each axis of the group to stop at its switch.
-        SetPosition()
-        If Status.Home Then HomeAxisStopped("X")
-    End Sub
-
-    Private Sub RPC_YHome(ByVal Flag As ElveTro.Driver.JogStoppedFlags) Handles RPC.YStopped
-        SetPosition()
-        If Status.Home Then HomeAxisStopped("Y")
-    End Sub
-
     Private Sub ZeroPosition_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZeroPositionX.Click, ZeroPositionY.Click, ZeroPositionZ.Click
         Select Case CStr(sender.Name)
             Case "ZeroPositionX" : ToolChanger.GReferenceX = RPC.X
