@@ -31,7 +31,6 @@ Partial Public Class MainForm
             ToolsArray(Value) += 1
             If FirstTool = 0 Then FirstTool = Value
         End If
-        ToolChanger.UseTool(Value)
     End Sub
 
     Private Sub GCode_SChanged(ByVal Value As Single) Handles GCode.SChanged

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' The tool changer: which of the ToolCount slots hold a tool (Active), the tool in the spindle
-''' (CurrentTool), the tools the loaded G-code uses, and the six references G54..G59 (index 0..5)
-''' of which GReferenceIndex is the one in use. Setting NewTool to another tool than CurrentTool
+''' (CurrentTool), and the six references G54..G59 (index 0..5) of which GReferenceIndex is the
+''' one in use. The tools the loaded G-code uses are MainForm's ToolsArray and FirstTool. Setting NewTool to another tool than CurrentTool
 ''' raises ToolChanging; the main form then runs the change.
 ''' </summary>
 Public Class ToolChangerForm
@@ -9,13 +9,11 @@ Public Class ToolChangerForm
 
     Public Structure ToolStructure
         Public Active As Boolean
-        Public Used As Boolean
     End Structure
 
     Public Tools(MainModule.MaxToolNumber) As ToolStructure
     Public ToolCount As Integer = 8
     Public CurrentTool As Integer
-    Public FirstTool As Integer
     ''' <summary>A change asked for by hand (tool list), not by the running G-code.</summary>
     Public FreeLoading As Boolean
     Public GReferenceIndex As Integer
@@ -86,26 +84,23 @@ Public Class ToolChangerForm
         End Set
     End Property
 
+    Public ReadOnly Property FirstTool() As Integer
+        Get
+            Return MainForm.FirstTool
+        End Get
+    End Property
+
     ''' <summary>False when the G-code uses a tool whose slot is not active.</summary>
     Public Function ToolsOK() As Boolean
         For I As Integer = 1 To MainModule.MaxToolNumber
-            If Tools(I).Used AndAlso Not (Tools(I).Active AndAlso I <= ToolCount) Then Return False
+            If MainForm.ToolsArray(I) <> 0 AndAlso Not (Tools(I).Active AndAlso I <= ToolCount) Then Return False
         Next
         Return True
     End Function
 
     Public Sub ClearUsedTool()
-        For I As Integer = 0 To MainModule.MaxToolNumber
-            Tools(I).Used = False
-        Next
-        FirstTool = 0
-    End Sub
-
-    ''' <summary>Records a T word of the G-code being read.</summary>
-    Public Sub UseTool(ByVal Tool As Integer)
-        If Tool < 1 OrElse Tool > MainModule.MaxToolNumber Then Return
-        Tools(Tool).Used = True
-        If FirstTool = 0 Then FirstTool = Tool
+        Array.Clear(MainForm.ToolsArray, 0, MainForm.ToolsArray.Length)
+        MainForm.FirstTool = 0
     End Sub
 
     Public Sub LoadSetting()
