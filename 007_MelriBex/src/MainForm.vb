@@ -589,6 +589,14 @@ Partial Public Class MainForm
         DoAction(Hotkey(Index).Name, True)
     End Sub
 
+    ''' <summary>
+    ''' Mono moves the focus on Ctrl+arrow keys before the form sees them; a hot key goes on to KeyDown.
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        If Status.HotkeyEnabled AndAlso GetHotkeyIndex(GetHotkeyName(keyData)) <> 0 Then Return False
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
     Private Sub MainForm_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         For Index As Integer = 1 To HotkeyCount
             If HotKeyDown(Index) <> 0 AndAlso (Hotkey(Index).KeyData And Keys.KeyCode) = e.KeyCode Then

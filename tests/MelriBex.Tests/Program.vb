@@ -77,10 +77,10 @@ Public Module Program
         Return D
     End Function
 
-    ''' <summary>Calls the handler Name of the object O, as its event does.</summary>
-    Public Sub Handle(ByVal O As Object, ByVal Name As String, ParamArray Args() As Object)
-        UI(Sub() O.GetType().GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(O, Args))
-    End Sub
+    ''' <summary>Calls the handler Name of the object O, as its event does, and gives back what it returns.</summary>
+    Public Function Handle(ByVal O As Object, ByVal Name As String, ParamArray Args() As Object) As Object
+        Return UI(Function() O.GetType().GetMethod(Name, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).Invoke(O, Args))
+    End Function
 
     ''' <summary>Answers the open or save dialog titled Title with the file name File.</summary>
     Public Sub FileDialog(ByVal Title As String, ByVal File As String)

@@ -52,8 +52,9 @@ Public Class SettingsTests
     <Fact>
     Public Sub HotKeyAndRemoteKeyRunTheirActions()
         Dim F As MainForm = Main()
-        ' Ctrl+Right jogs X+ while held.
+        ' Ctrl+Right jogs X+ while held; the form's dialog keys (focus moves) let it pass to KeyDown.
         Dim X0 As Single = UI(Function() F.RPC.X)
+        Assert.False(CBool(Handle(F, "ProcessDialogKey", Keys.Right Or Keys.Control)))
         Handle(F, "OnKeyDown", New KeyEventArgs(Keys.Right Or Keys.Control))
         ' Go Home is off while the jog runs and on again when it stops.
         Wait(Function() F.RPC.X > X0 + 0.2 AndAlso Not F.GoHome.Enabled)
