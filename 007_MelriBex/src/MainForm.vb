@@ -1,9 +1,5 @@
-Imports System.Drawing.Drawing2D
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
-
-#Region "Control Declarations"
-#End Region
 
 #Region "Start"
 
@@ -35,7 +31,6 @@ Partial Public Class MainForm
             ToolsArray(Value) += 1
             If FirstTool = 0 Then FirstTool = Value
         End If
-        ToolChanger.UseTool(Value)
     End Sub
 
     Private Sub GCode_SChanged(ByVal Value As Single) Handles GCode.SChanged
@@ -594,6 +589,14 @@ Partial Public Class MainForm
         DoAction(Hotkey(Index).Name, True)
     End Sub
 
+    ''' <summary>
+    ''' Mono moves the focus on Ctrl+arrow keys before the form sees them; a hot key goes on to KeyDown.
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        If Status.HotkeyEnabled AndAlso GetHotkeyIndex(GetHotkeyName(keyData)) <> 0 Then Return False
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
     Private Sub MainForm_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         For Index As Integer = 1 To HotkeyCount
             If HotKeyDown(Index) <> 0 AndAlso (Hotkey(Index).KeyData And Keys.KeyCode) = e.KeyCode Then
@@ -948,17 +951,6 @@ Partial Public Class MainForm
             JumpXYZ(RPC.X, RPC.Y, RPC.Z + Status.ZDetectorDis)
         End If
         If Status.Home Then HomeAxisStopped("Z")
-    End Sub
-
-    Private Sub RPC_XHome(ByVal Flag As ElveTro.Driver.JogStoppedFlags) Handles RPC.XStopped
-        ' Homing waits for each axis of the group to stop at its switch.
-        SetPosition()
-        If Status.Home Then HomeAxisStopped("X")
-    End Sub
-
-    Private Sub RPC_YHome(ByVal Flag As ElveTro.Driver.JogStoppedFlags) Handles RPC.YStopped
-        SetPosition()
-        If Status.Home Then HomeAxisStopped("Y")
     End Sub
 
     Private Sub ZeroPosition_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ZeroPositionX.Click, ZeroPositionY.Click, ZeroPositionZ.Click
