@@ -180,6 +180,19 @@ public class MelneNexTests
     }
 
     [Fact]
+    public void SignalArrayLampsShowWhichBitsAreOn()
+    {
+        SignalArray SA = new SignalArray();
+        SA.AddSignals(new[] { "A", "B" });
+        SA.Value = 1;
+        PictureBox PB = SA.Controls.OfType<PictureBox>().Single();
+        Bitmap B = new Bitmap(PB.Width, PB.Height);
+        PB.DrawToBitmap(B, new Rectangle(0, 0, B.Width, B.Height));
+        // Rows are 30 pixels high with the lamp centred: row 0 (bit 0, on) and row 1 (off).
+        Assert.NotEqual(B.GetPixel(8, 15), B.GetPixel(8, 45));
+    }
+
+    [Fact]
     public void FunctionGettersWriteTheirDefaultBack()
     {
         RegistryKey R = NewKey();
