@@ -157,12 +157,13 @@ Public Class PathTransformer
         End If
 
       ElseIf I1 = ActivePath.DataCount Then
-        ' Subtracting the offset on the last move cancels the first-move shift, so the net
-        ' displacement matches the untransformed path.
-        If UseTransformOffset Then
+        ' The first-move shift is taken back on the last move, so the net displacement matches the
+        ' untransformed path; a cutting last move is not shifted, the shift follows as its own traverse.
+        If UseTransformOffset And ActivePath.Blocks(ActivePath.Data(I1).Block).Status = Path.BlockStatus.Traverse Then
           RaiseEvent Transforming(CSng(Round(X * M11 + Y * M12 - OffsetX, 4)), CSng(Round(X * M21 + Y * M22 - OffsetY, 4)), CSng(Round((ActivePath.Data(I1).Z - ActivePath.Data(I2).Z) * ZFactor, 4)), ActivePath.Blocks(ActivePath.Data(I1).Block).Status = Path.BlockStatus.Traverse)
         Else
           RaiseEvent Transforming(CSng(Round(X * M11 + Y * M12, 4)), CSng(Round(X * M21 + Y * M22, 4)), CSng(Round((ActivePath.Data(I1).Z - ActivePath.Data(I2).Z) * ZFactor, 4)), ActivePath.Blocks(ActivePath.Data(I1).Block).Status = Path.BlockStatus.Traverse)
+          If UseTransformOffset Then RaiseEvent Transforming(CSng(Round(-OffsetX, 6)), CSng(Round(-OffsetY, 6)), 0.0!, True)
         End If
       Else
         RaiseEvent Transforming(CSng(Round(X * M11 + Y * M12, 4)), CSng(Round(X * M21 + Y * M22, 4)), CSng(Round((ActivePath.Data(I1).Z - ActivePath.Data(I2).Z) * ZFactor, 4)), ActivePath.Blocks(ActivePath.Data(I1).Block).Status = Path.BlockStatus.Traverse)

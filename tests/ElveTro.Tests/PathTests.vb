@@ -73,15 +73,38 @@ Public Class PathTests
             AddHandler T.FeedChanged, Sub(F) Feed = F
             AddHandler T.TransformEnd, Sub() Ended = True
             ' A quarter turn about the centre (10, 2) of the end points: the first move is
-            ' shifted by (12, -8) and the last takes the shift back.
+            ' shifted by (12, -8); the last move cuts, so a traverse after it takes the shift back.
             T.Transform(P, 0, -1, 1, 0, 1)
             Assert.Equal(New PointF(12, 2), Moves(0))
-            Assert.Equal(New PointF(-16, 8), Moves(Moves.Count - 1))
+            Assert.Equal(New PointF(-12, 8), Moves(Moves.Count - 1))
             Assert.Equal(-4, Moves.Sum(Function(M) M.X), 3)
             Assert.Equal(10, Moves.Sum(Function(M) M.Y), 3)
             Assert.Equal({3}, Flags.ToArray)
             Assert.Equal(300, Feed)
             Assert.True(Ended)
+        Finally
+            D.Terminate()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FlipAboutTheCentreKeepsARectangleThatEndsOnACut()
+        Dim D As New Driver
+        Try
+            Dim P As Path = D.MainPath
+            For Each M As PointF In {New PointF(40, 0), New PointF(0, 20), New PointF(-40, 0), New PointF(0, -20)}
+                P.AddBlock() : P.LineXYZ(M.X, M.Y, 0, False)
+            Next
+            P.EndOfPath()
+            Dim T As New PathTransformer, X As Single, Y As Single, Cuts As New List(Of PointF)
+            AddHandler T.Transforming, Sub(DX, DY, DZ, Traverse)
+                                           X += DX : Y += DY
+                                           If Not Traverse Then Cuts.Add(New PointF(X, Y))
+                                       End Sub
+            ' Flipped about its centre (20, 10): a traverse to (40, 0), then the same 40 by 20 cut round.
+            T.Transform(P, -1, 0, 0, 1, 1)
+            Assert.Equal({New PointF(0, 0), New PointF(0, 20), New PointF(40, 20), New PointF(40, 0)}, Cuts.ToArray)
+            Assert.Equal(New PointF(0, 0), New PointF(X, Y))
         Finally
             D.Terminate()
         End Try
