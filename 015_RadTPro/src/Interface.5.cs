@@ -130,7 +130,11 @@ namespace RadTPro
             // Runs also without tabs, for the elements on the form itself.
             RTimer.Enabled = true;
             if (EditMode) InitEditMode();
-            SetActiveTab(0);
+            // Elements invoke their commands on the form's thread, so the form's handle is made
+            // before the first tab shows their linked values.
+            IntPtr Handle = Platform.Handle;
+            // Tabs are numbered by the column they were added in, so the first may not be Tab1.
+            SetActiveTab(Math.Max(0, Array.FindIndex(Tab, T => T != null)));
             ToolPathBox.ViewType = Registry.GetStr(ToolPath, "View", "X,Y", "[view]");
             ToolPathBox.SetTableLimit();
             Platform.KeyDown += delegate (object s, KeyEventArgs e) { KeyboardLink(e, Flag.Down); };

@@ -45,10 +45,7 @@ namespace RadTPro.Tests
             RegistryKey B = Fresh();
             B.SetValue("Simulation", "True");
             if (Prepare != null) Prepare(B.CreateSubKey("Machine"));
-            Interface I = new Interface();
-            // Elements invoke their commands on the form's thread, as once the form is shown.
-            IntPtr H = Interface.Platform.Handle;
-            return I;
+            return new Interface();
         }
 
         public static RegistryKey Element(RegistryKey Parent, string Name, params string[] Values)

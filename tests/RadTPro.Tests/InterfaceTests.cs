@@ -70,6 +70,33 @@ namespace RadTPro.Tests
         }
 
         [Fact]
+        public void LinkedScrollAndTogglesShowTheirValuesAtStart()
+        {
+            Start(M =>
+            {
+                RegistryKey T = Element(M.CreateSubKey("Display"), "Tab1", "Enabled", "True");
+                Element(T, "Element110", "Type", "Scroll", "Link", "Velocity", "Height", "6");
+                Element(T, "Element120", "Type", "Toggle", "Text", "On", "Link", "Online", "Left", "3");
+                Element(T, "Element130", "Type", "CheckBox", "Text", "Line", "Link", "Online", "Left", "3", "Top", "2");
+            });
+            VerticalScrollBar S = Controls(Interface.Platform).OfType<VerticalScrollBar>().First();
+            Assert.Equal(100, S.Value);
+            Assert.True(((CheckBox)Find("On")).Checked);
+            Assert.True(((CheckBox)Find("Line")).Checked);
+            S.Value = 50;
+            Assert.Equal(0.5f, Interface.SolteZa.VelocityFactor);
+        }
+
+        [Fact]
+        public void FirstTabThatExistsIsShownAtStart()
+        {
+            Start(M => Element(Element(M.CreateSubKey("Display"), "Tab2", "Text", "Main", "Enabled", "True"),
+                "Element110", "Type", "Label", "Text", "Feed", "Link", "Feed", "Format", "0"));
+            Interface.Platform.Show();
+            Assert.True(Find("Feed 10").Visible);
+        }
+
+        [Fact]
         public void RunModeElementsActOnTheirLinks()
         {
             Interface I = Prepared();
