@@ -671,6 +671,8 @@ Public Class MainForm
 
       DrawStatus = DrawFlag.GCode
       Redraw(Triger1)
+      ' A line effect's last cut is still held back; a dot's held return to Z 0 is left to the lift.
+      If LineHeld AndAlso LZ <> 0 Then WriteLine(LX, LY, LZ, False)
 
       Code.WriteLine("G0Z" & ZUpValue)
       Code.WriteLine("G0X0Y0")

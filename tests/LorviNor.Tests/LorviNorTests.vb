@@ -140,6 +140,17 @@ Public Class LorviNorTests
     End Sub
 
     <Fact>
+    Public Sub LineEffectCutsItsLastRow()
+        LoadGrey(128)
+        C(Of RadioButton)("XAxisLine").Checked = True
+        Dim File As String = Path.Combine(Dir, "line.cnc")
+        ClickWithDialog("SaveFileButton", "SaveFile", File)
+        ' Rows run from X 1.25 to 17.25 and from 18.75 back to 2.75; the last one is cut before the lift.
+        Dim Lines = IO.File.ReadAllLines(File)
+        Assert.Equal({"G1Z-0.5022", "X2.75", "G0Z3", "G0X0Y0"}, Lines.Skip(Lines.Length - 6).Take(4).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub SavingTwiceWritesTheSameFile()
         LoadGrey(90, 5)
         C(Of RadioButton)("XYAxesNLine").Checked = True
