@@ -239,8 +239,8 @@ Public Class MainForm
 
 #Region "KeyDown"
     Private Sub MainForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        ' KeyPreview is set on the form, so these keys arrive here even when a child control has
-        ' focus.
+        ' KeyPreview is set on the form and ProcessDialogKey lets the arrows by, so these keys
+        ' arrive here even when a child control has focus.
         Select Case e.KeyCode
             ' Holding a key repeats KeyDown, so the jog call is issued again on every repeat.
             ' KeyUp stops it.
@@ -333,6 +333,17 @@ Public Class MainForm
         End Select
 
     End Sub
+
+    ''' <summary>
+    ''' Mono moves the focus on arrow keys before the form sees them; the arrows go on to KeyDown.
+    ''' </summary>
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        Select Case keyData And Keys.KeyCode
+            Case Keys.Right, Keys.Left, Keys.Up, Keys.Down
+                Return False
+        End Select
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
 
     Private Sub MainForm_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         Select Case e.KeyCode

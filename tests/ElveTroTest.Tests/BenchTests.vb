@@ -49,6 +49,12 @@ Public Class BenchTests
         Raise(F, If(Up, "OnKeyUp", "OnKeyDown"), New KeyEventArgs(K))
     End Sub
 
+    ''' <summary>Sends a key down or up to the control T as Mono's message loop does: dialog keys first.</summary>
+    Private Sub Send(ByVal T As Control, ByVal K As Keys, Optional ByVal Up As Boolean = False)
+        Dim M As Message = Message.Create(T.Handle, If(Up, &H101, &H100), New IntPtr(K), IntPtr.Zero)
+        If Up OrElse Not T.PreProcessMessage(M) Then GetType(Control).GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(T, {M})
+    End Sub
+
     Private Function Lit(ByVal Prefix As String, ByVal Count As Integer) As String
         Return String.Concat(Enumerable.Range(1, Count).Select(Function(I) If(C(Of Signal)(Prefix & I).SwitchOn, "1", "0")))
     End Function
@@ -125,6 +131,19 @@ Public Class BenchTests
         Assert.False(C(Of Signal)("YReady").SwitchOn)
         C(Of Button)("Reset").PerformClick()
         Assert.True(Wait(Function() C(Of Signal)("YReady").SwitchOn))
+    End Sub
+
+    <Fact>
+    Public Sub ArrowKeysActWithTheFocusOnAButton()
+        Dim Close = C(Of Button)("CloseButton")
+        Close.Select()
+        Send(Close, Keys.Up) : Send(Close, Keys.Up, True)
+        Assert.Equal(C(Of BigScroll)("AO").LargeChange, RPC.DA)
+        Send(Close, Keys.Right)
+        Assert.True(Wait(Function() RPC.X > 0.2))
+        Send(Close, Keys.Right, True)
+        Assert.True(Wait(Function() RPC.XStatus = 0))
+        Assert.Same(Close, F.ActiveControl)
     End Sub
 
     <Fact>
