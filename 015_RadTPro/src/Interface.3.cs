@@ -19,7 +19,7 @@ namespace RadTPro
 			// Example start of the summary: "G90,G98,G54,F1500.5," before the interrupt codes are
 			// appended.
 			string _Codes = (G91 ? "G91," : "G90,") + (G99 ? "G99," : "G98,") + "G" + CurrentReference;
-			_Codes += ",F" + Math.Round(CB.Velocity, 1) + ",";
+			_Codes += ",F" + Math.Round(CB.Velocity * 60, 1) + ",";
 			// Interrupt may be stored negative, so its magnitude is used as a one-based index; a
 			// value of zero would index -1 and throw.
 			var C = Interrupts[Math.Abs(CB.Interrupt) - 1];

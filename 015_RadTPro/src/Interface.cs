@@ -276,7 +276,7 @@ namespace RadTPro
         private void SetGCode()
         {
             #region Axes
-            string ca = Registry.GetStr(GCodeReg, "Axes", Registry.GetStr(ToolPath, "Axes", "X,Y")).Replace(" ", "").ToUpper();
+            string ca = Registry.GetStr(GCodeReg, "Axes", Registry.GetStr(ToolPath, "Axes", "X,Y,Z")).Replace(" ", "").ToUpper();
             string nAxes = "";
             foreach (string A in ca.Split(','))
             {
@@ -792,7 +792,7 @@ namespace RadTPro
                 RegistryKey v = GCode.CreateSubKey("Default");
                 v.SetValue("Text", "Unknown files");
                 v.SetValue("Tangent", "False");
-                v.SetValue("AbsoluteIJK", "True");
+                v.SetValue("AbsoluteIJK", "False");
                 v.SetValue("Merged", "False");
                 v.SetValue("HeaderMask", "");
                 v.SetValue("Change", "");
@@ -814,7 +814,7 @@ namespace RadTPro
                     Ext.Tangent = Registry.GetBool(Key, "Tangent", false);
                     if (s.ToUpper() != "DXF")
                     {
-                        Ext.AbsoluteIJK = Registry.GetBool(Key, "AbsoluteIJK", true);
+                        Ext.AbsoluteIJK = Registry.GetBool(Key, "AbsoluteIJK", false);
                         #region Worked 2012/11/15
                         string Coefficient = Registry.GetStr(Key, "AxesCoefficient", "", true).Trim();
 

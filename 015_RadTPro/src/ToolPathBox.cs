@@ -183,6 +183,7 @@ namespace RadTPro
             PointRadius = 5;
             FlatBorder = false;
             FlatDesignBorder = false;
+            FocusOnToolPath = true;
         }
 
         private void ToolPathBox_MouseDoubleClick(Object sender, MouseEventArgs e)

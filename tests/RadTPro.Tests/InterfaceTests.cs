@@ -1,4 +1,5 @@
 using System;
+using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
 using Microsoft.Win32;
@@ -169,6 +170,56 @@ namespace RadTPro.Tests
             I.OpenFile(File("part.dxf", "0\nSECTION\n2\nENTITIES\n0\nLINE\n8\n0\n10\n0\n20\n0\n11\n40\n21\n15\n0\nENDSEC\n0\nEOF\n"));
             Assert.Equal(40, P.Max[0] - P.Min[0], 3);
             Assert.Equal(15, P.Max[1] - P.Min[1], 3);
+        }
+
+        static Interface Viewer()
+        {
+            return Start(M =>
+            {
+                RegistryKey T = Element(M.CreateSubKey("Display"), "Tab1", "Enabled", "True");
+                Element(T, "Element110", "Type", "ToolPath", "Width", "6", "Height", "6");
+                Element(T, "Element120", "Type", "GCode", "Left", "7", "Width", "4", "Height", "6");
+                Element(T, "Element130", "Type", "ProgressBar", "Top", "7", "Width", "10");
+            });
+        }
+
+        [Fact]
+        public void OpensADrillCycleIntoThePath()
+        {
+            Interface I = Viewer();
+            Timer T = new Timer { Interval = 50 };
+            T.Tick += delegate { foreach (Form F in Application.OpenForms.Cast<Form>().Where(f => f != Interface.Platform).ToArray()) F.Close(); };
+            T.Start();
+            I.OpenFile(File("part2.nc", "G90\nG0 X10 Y10 Z5\nG81 X10 Y10 Z-5 R2 F200\nX30 Y10\nX30 Y30\nG80\nG0 X0 Y0 Z10\n"));
+            T.Stop();
+            JalreRio.ToolPath P = Interface.SolteZa.MainPath;
+            Assert.Equal(new[] { "Z-5", "Z5", "X30 Y10", "Z-5", "Z5", "X30 Y30", "Z-5", "Z5" }, P.BlockArray.Skip(3).Take(8).Select(b => b.Text));
+            Assert.Equal(new double[] { 30, 10, -5 }, P.BlockArray[6].Location);
+            Assert.True(P.BlockArray[6].Interrupt > 0 && P.BlockArray[7].Interrupt < 0);
+            Assert.Equal(12, P.BlockCount);
+        }
+
+        [Fact]
+        public void ArcFileShowsWorkSizeFeedAndItsPath()
+        {
+            Interface I = Viewer();
+            ToolPathBox B = Controls(Interface.Platform).OfType<ToolPathBox>().First();
+            IntPtr H = B.Handle;
+            I.OpenFile(File("arc.nc", "G90 G21\nG0 X0 Y0 Z5\nG1 Z-1 F300\nG1 X40 Y0\nG1 X40 Y30\nG2 X20 Y50 I-20 J0\nG1 X0 Y30\nG1 X0 Y0\nG0 Z5\nM30\n"));
+            ProgBar Bar = Controls(Interface.Platform).OfType<ProgBar>().First();
+            Assert.Contains("DX:40.0DY:50.0", Bar.Text.Replace(" ", ""));
+            Call(I, "GCodeBox_BlockChanged", 4);
+            Call(I, "GCodeBox_GetInformation", 4);
+            Assert.EndsWith(",F300", Bar.Text);
+            Bitmap Bm = new Bitmap(B.Width, B.Height);
+            Call(B, "OnPaint", new PaintEventArgs(Graphics.FromImage(Bm), B.ClientRectangle));
+            Func<Color, int> Span = C =>
+            {
+                var Xs = (from x in Enumerable.Range(0, Bm.Width) from y in Enumerable.Range(0, Bm.Height) where Bm.GetPixel(x, y).ToArgb() == C.ToArgb() select x).DefaultIfEmpty();
+                return Xs.Max() - Xs.Min();
+            };
+            Assert.True(Span(Color.White) > B.Width / 2, "the path");
+            Assert.True(Span(Color.Blue) > B.Width / 2, "the selected line");
         }
 
         [Fact]
