@@ -77,8 +77,8 @@ namespace RadTPro.Tests
             {
                 RegistryKey T = Element(M.CreateSubKey("Display"), "Tab1", "Enabled", "True");
                 Element(T, "Element110", "Type", "Scroll", "Link", "Velocity", "Height", "6");
-                Element(T, "Element120", "Type", "Toggle", "Text", "On", "Link", "Online", "Left", "3");
-                Element(T, "Element130", "Type", "CheckBox", "Text", "Line", "Link", "Online", "Left", "3", "Top", "2");
+                Element(T, "Element120", "Type", "Toggle", "Text", "On", "Link", "Feed", "Left", "3");
+                Element(T, "Element130", "Type", "CheckBox", "Text", "Line", "Link", "Feed", "Left", "3", "Top", "2");
             });
             VerticalScrollBar S = Controls(Interface.Platform).OfType<VerticalScrollBar>().First();
             Assert.Equal(100, S.Value);
