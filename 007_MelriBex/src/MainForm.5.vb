@@ -316,7 +316,7 @@ Partial Public Class MainForm
         If e.KeyChar = Chr(Keys.Escape) Then
             ' Escape restores only Status.Diameter, from the saved value with 1000.0 passed as
             ' default and a minimum of 1. The text box is not rewritten here.
-            Status.Diameter = Math.Max(Setting.GetValue("Diameter", 1000.0F), 1)
+            Status.Diameter = Math.Max(CSng(Setting.GetValue("Diameter", 1000.0F)), 1)
         End If
     End Sub
 

@@ -109,7 +109,7 @@ Partial Public Class MainForm
             .CutterPostEnabled = Setting.GetValue("CNCCutterPostEnabled", CNCCutterPostEnabled0)
             .AfterCut = Setting.GetValue("CNCAfterCut", CNCAfterCut0)
             .RotaryEnabled = Setting.GetValue("RotaryEnabled", False)
-            .Diameter = Math.Max(Setting.GetValue("Diameter", Diameter0), 1)
+            .Diameter = Math.Max(CSng(Setting.GetValue("Diameter", Diameter0)), 1)
             ' Input pins by their action, see ShortcutModule.
             .LimitXNPin = InPins("_LimitX-") : .LimitXPPin = InPins("_LimitX+")
             .LimitYNPin = InPins("_LimitY-") : .LimitYPPin = InPins("_LimitY+")

@@ -49,4 +49,21 @@ Public Class StartTests
            End Sub)
     End Sub
 
+    <Fact>
+    Public Sub SavedDiameterIsReadBackAtTheNextStartAndOnEscape()
+        Dim F As MainForm = Main()
+        ' Closing validates the box and saves it; the registry gives the value back as text.
+        UI(Sub()
+               F.Diameter.Text = "250"
+               Handle(F, "Diameter_Validating", Nothing, Nothing)
+               F.RefreshSystemSetting(False)
+               Assert.Equal(250.0!, Status.Diameter)
+               Status.Diameter = 7
+               Handle(F, "Diameter_KeyPress", F.Diameter, New KeyPressEventArgs(ChrW(Keys.Escape)))
+               Assert.Equal(250.0!, Status.Diameter)
+               Setting.SetValue("Diameter", Diameter0)
+               F.RefreshSystemSetting(False)
+           End Sub)
+    End Sub
+
 End Class
