@@ -267,6 +267,10 @@ Partial Public Class MainForm
                 SleepAction.M30 = True
                 SleepAction.Active = True
                 Return
+            Case 6
+                ' The tool of the block (GCode_TChanged) changes at this block.
+                SleepAction.Active = True
+                Return
             Case 99
                 SleepAction.M99 = True
                 SleepAction.Active = True

@@ -587,6 +587,8 @@ Partial Public Class MainForm
 							If O.M4 Then Status.RouterSpindleRotationCW = False
 							If O.M5 Then SetRouterPower(False)
 						Else
+							' The tool of an M6 is in the spindle already: the run goes on.
+							If O.Equals(New SleepActionStructure With {.Active = True, .T = O.T}) Then RPC.RunXYZ(RunDirection)
 							' S without M3 or M4 keeps the current direction. The spindle delay is
 							' skipped (interval 0) when power is already on.
 							If O.M3 Or (O.S > 0 And Not O.M4 And Status.RouterSpindleRotationCW) Then

@@ -164,10 +164,17 @@ Partial Public Class MainForm
                                 Report.Add("Tool Changing Finished", True)
                                 ToolChanger.CurrentTool = ToolChanger.NewTool
 
-                                SubAction = SubActionFlag.None
+                                If Status.Run = OperationStatus.RunOperation.RunForward Or Status.Run = OperationStatus.RunOperation.RunBackward Then
+                                    ' In a run, the tool goes back to where the run stopped and
+                                    ' the run goes on (SubActionFlag.Run).
+                                    SubAction = SubActionFlag.Run
+                                    JumpXYZ(GReferenceX + PathX, GReferenceY + PathY, GReferenceZ + PathZ)
+                                Else
+                                    SubAction = SubActionFlag.None
 
-                                ' After the change, the tool returns to the last saved XY at Z 0.
-                                JumpXYZ(LastX, LastY, 0)
+                                    ' After the change, the tool returns to the last saved XY at Z 0.
+                                    JumpXYZ(LastX, LastY, 0)
+                                End If
                             Case 9
                                 RPC.TimerEnabled = False
                                 RPC.OutPortPins(0, Status.OutToolCleaner)

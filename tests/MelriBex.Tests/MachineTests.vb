@@ -135,4 +135,25 @@ Public Class MachineTests
            End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ToolChangeRunsAtTheBlockOfItsM6()
+        Dim F As MainForm = Main()
+        UI(Sub()
+               Setting.SetValue("CNCToolChangerEnabled", True)
+               F.RefreshSystemSetting(False)
+               F.LoadFile(TempFile("tools.nc", String.Join(vbLf, "T1 M6", "G1X10F600", "T2 M6", "G1X15Y15", "G0Z0", "M30")))
+               F.ToolChanger.CurrentTool = 1
+               F.RPC.Z = 0
+           End Sub)
+        ' The controller stops at the second sleep mark, after block 2: the one of T2 M6.
+        Handle(F, "RPC_XYZStopped", ElveTro.Driver.RunStoppedFlags.Sleep, 2)
+        Wait(Function() F.ToolChanger.CurrentTool = 2)
+        UI(Sub()
+               Assert.Contains(F.Report.Lines, Function(L) L.EndsWith("Tool Changing 1 > 2"))
+               Setting.SetValue("CNCToolChangerEnabled", False)
+               F.RefreshSystemSetting(False)
+               F.FileClear.PerformClick()
+           End Sub)
+    End Sub
+
 End Class
