@@ -530,16 +530,17 @@ Module MainModule
 
     Public Function WhichControl(ByVal F As Form, ByVal P As Point) As Control
         For Each CC As Control In F.Controls
-            ' Children are searched before the container itself, so the deepest control under the
-            ' point wins.
+            Dim Pp As Point = DirectCast(CC, Control).PointToClient(P)
+            ' The comparisons are strict, so a point on a control's left or top edge (0) does not
+            ' count as inside it.
+            If Not (Pp.X > 0 AndAlso Pp.Y > 0 AndAlso Pp.X < DirectCast(CC, Control).Width AndAlso Pp.Y < DirectCast(CC, Control).Height) Then Continue For
+            ' Children are searched, within the container's area, before the container itself, so
+            ' the deepest control under the point wins.
             If DirectCast(CC, Control).HasChildren Then
                 Dim C As Control = InControl(CC, P)
                 If Not C Is Nothing Then Return C
             End If
-            Dim Pp As Point = DirectCast(CC, Control).PointToClient(P)
-            ' The comparisons are strict, so a point on a control's left or top edge (0) does not
-            ' count as inside it.
-            If Pp.X > 0 AndAlso Pp.Y > 0 AndAlso Pp.X < DirectCast(CC, Control).Width AndAlso Pp.Y < DirectCast(CC, Control).Height Then Return CC
+            Return CC
         Next
         Return Nothing
     End Function
@@ -547,12 +548,13 @@ Module MainModule
 
     Private Function InControl(ByVal C As Control, ByVal P As Point) As Control
         For Each CC As Control In C.Controls
+            Dim Pp As Point = DirectCast(CC, Control).PointToClient(P)
+            If Not (Pp.X > 0 AndAlso Pp.Y > 0 AndAlso Pp.X < DirectCast(CC, Control).Width AndAlso Pp.Y < DirectCast(CC, Control).Height) Then Continue For
             If DirectCast(CC, Control).HasChildren Then
                 Dim Ctrl As Control = InControl(CC, P)
                 If Not Ctrl Is Nothing Then Return Ctrl
             End If
-            Dim Pp As Point = DirectCast(CC, Control).PointToClient(P)
-            If Pp.X > 0 AndAlso Pp.Y > 0 AndAlso Pp.X < DirectCast(CC, Control).Width AndAlso Pp.Y < DirectCast(CC, Control).Height Then Return CC
+            Return CC
         Next
         Return Nothing
     End Function

@@ -129,6 +129,9 @@ Public Class MenuTests
                Cursor.Position = F.JogXP.PointToScreen(New Point(10, 10))
            End Sub)
         Wait(Function() F.QHToolTip.ToolTipTitle = "Jog X+")
+        ' Reset lies over the part of the G-code list's picture box that the list does not show.
+        UI(Sub() Cursor.Position = F.NavigatorReset.PointToScreen(New Point(10, 10)))
+        Wait(Function() F.QHToolTip.ToolTipTitle = "Reset")
         UI(Sub() F.CMSHelpQuick.PerformClick())
     End Sub
 
