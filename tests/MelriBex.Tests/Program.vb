@@ -19,6 +19,10 @@ Public Module Program
             Environment.SetEnvironmentVariable("FTD2XX_STUB_EEPROM", IO.Path.Combine(Home, "eeprom"))
             Environment.SetEnvironmentVariable("FTD2XX_STUB_KEYS", IO.Path.Combine(Home, "keys"))
             SetInputs(&HFFFF)
+            ' At the end of the run xunit unloads this domain, which aborts the program's thread. An abort
+            ' caught in a window procedure goes on to Application.Exit, and closing the main window ends
+            ' the program (End), which an unloading domain can't do: the run would hang.
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() AddHandler Application.ThreadException, AddressOf Unloading
             Dim Ready As New Threading.ManualResetEvent(False)
             Dim T As New Threading.Thread(Sub()
                                               Host = New Form
@@ -39,6 +43,10 @@ Public Module Program
         Wait(Function() Application.OpenForms.OfType(Of Form).Count(Function(D) D.Visible) = 1)
         Return F
     End Function
+
+    ''' <summary>Lets the abort of the program's thread end its message loop.</summary>
+    Private Sub Unloading(ByVal Sender As Object, ByVal E As Threading.ThreadExceptionEventArgs)
+    End Sub
 
     ''' <summary>The stand-in's 16 input pins (1 = open), power on, no drive alarm.</summary>
     Public Sub SetInputs(ByVal Pins As Integer)
