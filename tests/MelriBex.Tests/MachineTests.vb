@@ -104,7 +104,7 @@ Public Class MachineTests
         Wait(Function() Not F.RPC.ZDetectorEnabled)
         Mouse(F.CNCRouterZDetector, False)
         UI(Sub()
-               Assert.True(F.RPC.Z < -Status.ZDetectorDis)
+               Assert.True(F.ToolChanger.GReferenceZ < -Status.ZDetectorDis)
                Assert.Equal(F.GReferenceZ, F.ToolChanger.GReferenceZ)
                Assert.Equal(F.ToolChanger.GReferenceZ, Val(F.ReferenceZ.Text), 3)
                InPortArray(12) = "None"
