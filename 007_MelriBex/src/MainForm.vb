@@ -751,7 +751,7 @@ Partial Public Class MainForm
     Private Sub Transform_FlagExist(ByVal Flag As UShort) Handles Transform.FlagExist
         Dim O As SleepActionStructure = SleepActionArray(Flag)
         Dim Text As String = ""
-        If O.T > 0 Then Text &= "T" & O.T
+        If O.T > 0 Then Text &= "T" & O.T & "M6"
         If O.S > 0 Then Text &= "S" & O.S
         If O.M3 Then Text &= "M3"
         If O.M4 Then Text &= "M4"

@@ -679,7 +679,7 @@ namespace RadTPro
             EditMode = true;
             SetDisplay();
             InitEditMode();
-            SetActiveTab(0);
+            SetActiveTab(Math.Max(0, Array.FindIndex(Tab, T => T != null)));
         }
 
         /// <summary>

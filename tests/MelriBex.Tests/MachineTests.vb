@@ -142,6 +142,11 @@ Public Class MachineTests
                Setting.SetValue("CNCToolChangerEnabled", True)
                F.RefreshSystemSetting(False)
                F.LoadFile(TempFile("tools.nc", String.Join(vbLf, "T1 M6", "G1X10F600", "T2 M6", "G1X15Y15", "G0Z0", "M30")))
+               ' A transform writes each pause back, a tool with its M6.
+               F.EditFlipH.PerformClick()
+               Dim Blocks = Enumerable.Range(0, F.MainGCodeList.Count).Select(Function(I) F.MainGCodeList.GetBlockText(I))
+               Assert.Contains("T1M6", Blocks)
+               Assert.Contains("T2M6", Blocks)
                F.ToolChanger.CurrentTool = 1
                F.RPC.Z = 0
            End Sub)

@@ -89,12 +89,20 @@ namespace RadTPro.Tests
         }
 
         [Fact]
-        public void FirstTabThatExistsIsShownAtStart()
+        public void FirstTabThatExistsIsShownAtStartAndInEditMode()
         {
-            Start(M => Element(Element(M.CreateSubKey("Display"), "Tab2", "Text", "Main", "Enabled", "True"),
-                "Element110", "Type", "Label", "Text", "Feed", "Link", "Feed", "Format", "0"));
+            Interface I = Start(M =>
+            {
+                Element(Element(M.CreateSubKey("Display"), "Tab2", "Text", "Main", "Enabled", "True"),
+                    "Element110", "Type", "Label", "Text", "Feed", "Link", "Feed", "Format", "0");
+                Element(M, "Keyboard\\F3", "Link", "EditMode");
+            });
             Interface.Platform.Show();
             Assert.True(Find("Feed 10").Visible);
+            // So does the EditMode command, with the label's own text.
+            Call(I, "KeyboardLink", new KeyEventArgs(Keys.F3), Interface.Flag.Down);
+            Assert.True(I.EditMode);
+            Assert.True(Find("Feed").Visible);
         }
 
         [Fact]
