@@ -458,8 +458,10 @@ namespace RadGCPro
             FileInfo File = new FileInfo(FileName);
             if (File.Exists && File.Length > 0)
             {
-                this.FileName = myFileName = FileName;
-                return Open(File.OpenText(), Start, Length);
+                myFileName = FileName;
+                bool Result = Open(File.OpenText(), Start, Length);
+                this.FileName = FileName;
+                return Result;
             }
             return false;
         }
