@@ -130,7 +130,7 @@ namespace MelneNex.Controls
                     Invalidate();
                 }
             }
-            else if (e.Button == MouseButtons.None && EditMode == EditModes.ManualArrange)
+            else if (e.Button == MouseButtons.None && EditMode == EditModes.ManualArrange && myPart != null)
             {
                 // In manual arrange, hovering highlights the disabled part under the cursor as the
                 // candidate for the next place. An enabled part under the cursor leaves the
@@ -341,6 +341,7 @@ namespace MelneNex.Controls
         /// </summary>
         public int FindObject(PointF P)
         {
+            if (Part == null) return -1;
             for (int N = 0; N < Part.Length; N++)
             {
                 PointF[] Q = Part[N].DrawPoints;
@@ -648,6 +649,7 @@ namespace MelneNex.Controls
                     P.DrawPoints[N].Y = Convert.ToSingle(P.BasePoints[N].Y);
                 }
 
+            SetLimit();
             Invalidate();
         }
         /// <summary>
@@ -664,6 +666,7 @@ namespace MelneNex.Controls
                     P.DrawPoints[N].X = Convert.ToSingle(P.BasePoints[N].X);
                 }
 
+            SetLimit();
             Invalidate();
         }
         /// <summary>
