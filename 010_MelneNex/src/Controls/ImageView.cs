@@ -52,8 +52,8 @@ namespace MelneNex.Controls
         {
             // Distance of Point from the drawn image's edge, using the same Maximum/2 - Value
             // offset as the paint handler.
-            float X = Point.X - Rec.Left - (HS.Maximum >> 1) + HS.Value;
-            float Y = Point.Y - Rec.Top - (VS.Maximum >> 1) + VS.Value;
+            float X = Point.X - Rec.Left - (HS.Enabled ? (HS.Maximum >> 1) - HS.Value : 0);
+            float Y = Point.Y - Rec.Top - (VS.Enabled ? (VS.Maximum >> 1) - VS.Value : 0);
 
             // Taken before SetScroll overwrites K, so K1 is the ratio of new to old scale.
             float K0 = K;
