@@ -52,7 +52,11 @@ public class MelneNexTests
         // A Double type registered with int bounds clamps as a double.
         M.AddKey(@"axis\x", "Far", "Double", 0).SetValue("-3e9");
         Assert.Equal(-1e9, M.GetKey(@"axis\x", "Far").Value);
+        // Saved on a comma-decimal culture, a double is still written in the format that loading reads.
+        System.Globalization.CultureInfo Culture = System.Threading.Thread.CurrentThread.CurrentCulture;
+        System.Threading.Thread.CurrentThread.CurrentCulture = new System.Globalization.CultureInfo("de-DE");
         M.Save();
+        System.Threading.Thread.CurrentThread.CurrentCulture = Culture;
         Assert.False(M.Root.Changed);
 
         Manager M2 = new Manager("settings", Base, false);

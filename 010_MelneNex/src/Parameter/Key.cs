@@ -312,7 +312,7 @@ namespace MelneNex.Parameter
           case BaseType.Double:
             {
               double Val = Convert.ToDouble( Value );
-              Registry.SetValue( Name, Val.ToString( "0.############" ) );
+              Registry.SetValue( Name, Val.ToString( "0.############", Manager.Culture ) );
               break;
             }
           case BaseType.Bool:
