@@ -171,6 +171,8 @@ namespace MelneNex.Parameter
                 return Text;
             if (Text.StartsWith("!"))
                 return Text.Substring(1);
+            if (!Translator)
+                return Text;
             string Trn = null;
             if (myHlp.TryGetValue(Text, out Trn))
                 return Trn;
@@ -196,6 +198,8 @@ namespace MelneNex.Parameter
                 return Text;
             if (Text.StartsWith("!"))
                 return Text.Substring(1);
+            if (!Translator)
+                return Text;
             string Trn = null;
             if (myDic.TryGetValue(Text, out Trn))
                 return Trn;
@@ -712,7 +716,7 @@ namespace MelneNex.Parameter
         /// <summary>
         /// Produces regedit text. The header line is needed for .reg import. SaveRootKeys also
         /// writes the start node's own keys; subnodes are always written. Quotes and backslashes
-        /// inside values are not escaped.
+        /// inside names and values are escaped.
         /// </summary>
         public string ExportRegistry(string Path, bool SaveRootKeys)
         {
@@ -724,7 +728,7 @@ namespace MelneNex.Parameter
                 Writer.AppendLine();
                 Writer.AppendLine("[" + N.Registry.Name + "]");
                 foreach (Key K in N.Keys)
-                Writer.AppendLine("\"" + K.Name.ToString(Culture) + "\"=\"" + K.ToString().ToString(Culture) + "\"");
+                Writer.AppendLine("\"" + RegEscape(K.Name.ToString(Culture)) + "\"=\"" + RegEscape(K.ToString().ToString(Culture)) + "\"");
             }
             foreach (Node NN in N.Nodes)
             ExportRegistryLoop(NN, Writer);
@@ -735,9 +739,13 @@ namespace MelneNex.Parameter
             Writer.AppendLine();
             Writer.AppendLine("[" + NN.Registry.Name + "]");
             foreach (Key K in NN.Keys)
-            Writer.AppendLine("\"" + K.Name.ToString(Culture) + "\"=\"" + K.ToString().ToString(Culture) + "\"");
+            Writer.AppendLine("\"" + RegEscape(K.Name.ToString(Culture)) + "\"=\"" + RegEscape(K.ToString().ToString(Culture)) + "\"");
             foreach (Node N in NN.Nodes)
             ExportRegistryLoop(N, Writer);
+        }
+        private static string RegEscape(string Text)
+        {
+            return Text == null ? Text : Text.Replace("\\", "\\\\").Replace("\"", "\\\"");
         }
     }
 }
