@@ -41,6 +41,7 @@ namespace MelneNex.Parameter
                     KeyLabel.Enabled =
                     Description.Enabled = b;
                 SelectedNode = null;
+                SelectKey.Visible = false;
             }
             else
             {
