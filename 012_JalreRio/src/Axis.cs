@@ -502,7 +502,7 @@ namespace JalreRio {
                     } else {
                         // Stopped short of a target behind it, so it reverses toward L1.
                         Direct = Math.Sign(L1 - L0);
-                        Vcap = Math.Min(LimitVelocity, JogVelocity);
+                        Vcap = this.Limit(Direct) ? 0 : Math.Min(LimitVelocity, JogVelocity);
                         myLocates[myHeader++ & 0x3FFF] = L0;
                         myStopHeader = myHeader;
                     }

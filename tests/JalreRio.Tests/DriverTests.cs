@@ -77,6 +77,14 @@ public class DriverTests
         Assert.InRange(Back, -2, 1.5);
         if (Counted) Assert.Equal(Math.Round(Back / 0.01) - 5, Simulator.Controller.Pulse[1] - P0);
         Assert.Equal(Driver.AxisFlag.None, D.Status.Jog);
+
+        // A jog from rest toward an active limit (a normally closed pin that reads open) stays put.
+        D.Axes[1].PLimitPinNC = true;
+        D.Axes[1].PLimitPin = (Driver.IOPin)1;
+        Thread.Sleep(100);
+        D.Jog(1, 2, 10);
+        Thread.Sleep(500);
+        Assert.Equal(Back, D.Axes[1].Location);
         D.Close();
     }
 
