@@ -155,7 +155,7 @@ namespace JalreRio {
                     uint i;
                     for (i = BufferIndex; i < BufferIndex + BUFFERSIZE; i += 2) {
                         if ((Buffer[i & BUFFERMASK] & 0x40) != 0)
-                            if (++mi == MCount) break;
+                            if (++mi == MCount) { i += 2; break; }
                     }
                     BufferCount = i & BUFFERMASK;
                     break;
