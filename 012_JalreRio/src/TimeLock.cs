@@ -419,7 +419,7 @@ public class TimeLock
     }
     public void WorkEnd()
     {
-        if (myWorkTime > 0)
+        if (myWorkTime != 0)
         {
             int T = Environment.TickCount;
             // Skipped when TickCount has wrapped past the start, so that span is lost rather than
