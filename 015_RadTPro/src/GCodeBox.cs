@@ -163,6 +163,7 @@ namespace RadTPro {
         P[i] = new Point(Interface.Space, Convert.ToInt32(X + HH * i));
       }
       LR = new Rectangle(0, 0, Slider.Left, Height - 1);
+      if (ListCount >= 0) ListCount = Math.Min(Lines, myBlockCount);
     }
 
     int YYY;
