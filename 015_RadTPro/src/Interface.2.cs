@@ -72,7 +72,7 @@ namespace RadTPro
                                 if (Flip_X) { Loc[TP.AxisCount + 3] = Math.PI - Loc[TP.AxisCount + 3]; }
                                 if (Flip_Y) { Loc[TP.AxisCount + 3] = -Loc[TP.AxisCount + 3]; }
                                 //Arc Direction
-                                Loc[TP.AxisCount + 1] = -Loc[TP.AxisCount + 1];
+                                if (Flip_X != Flip_Y) { Loc[TP.AxisCount + 1] = -Loc[TP.AxisCount + 1]; }
                                 Loc[TP.AxisCount + 4] *= MX; Loc[TP.AxisCount + 5] *= MY;
                             }
                         }
@@ -124,8 +124,9 @@ namespace RadTPro
                                     double PartAngle = Angle2 + (j * dAngle);
                                     // New points hold only the axis values, so they no longer
                                     // count as arcs in later passes. Axes other than X, Y and Z
-                                    // are left at 0.
+                                    // keep the values of the arc's end point.
                                     Add.Location = new double[TP.AxisCount];
+                                    Array.Copy(Loc, Add.Location, TP.AxisCount);
                                     Add.Location[PXIndex]= cx+R*Math.Cos(PartAngle);
                                     Add.Location[PYIndex] = cy + R * Math.Sin(PartAngle);
                                     // This tests PZIndex > 0 while the lines above test PZIndex <
