@@ -331,10 +331,11 @@ namespace RadTPro
 				else
 				{
 					// Commas are turned into points so either decimal sign is accepted; text that
-					// fails to parse gives 0.
+					// fails to parse is not sent.
 					string Text = T.Text.Replace(",", ".");
 					double V;
-					double.TryParse(Text, System.Globalization.NumberStyles.Float, Registry.Culture.NumberFormat, out V);
+					if (!double.TryParse(Text, System.Globalization.NumberStyles.Float, Registry.Culture.NumberFormat, out V))
+						return;
 					V = Math.Round(V, O.Precision);
 					// The command is only called when the rounded value really changed.
 					if (O.Value != V)
