@@ -90,7 +90,7 @@ namespace RadTPro
             BaseReg.CreateSubKey("Backup");
             BaseReg.DeleteSubKeyTree("Backup");
 
-            BaseReg.DeleteSubKeyTree("Dictionary");
+            BaseReg.DeleteSubKeyTree("Dictionary", false);
 
             foreach (string s in SubKeys)
             {
@@ -509,6 +509,7 @@ namespace RadTPro
                     G04 = true;
                     break;
                 case 80:
+                    G01239 = Value;
                     SolteZa.MainPath.Feed = NormalFeed;
                     break;
                 case 81:
@@ -541,7 +542,7 @@ namespace RadTPro
             // Feeds given inside a drilling cycle are not stored as NormalFeed, so G80 can restore
             // the feed from before the cycle. The path feed is per second, which is why the value
             // is divided by 60.
-            if (G01239 < 80) NormalFeed = Value;
+            if (G01239 <= 80) NormalFeed = Value / 60;
             SolteZa.MainPath.Feed = Value / 60;
         }
 
@@ -664,10 +665,11 @@ namespace RadTPro
                     #endregion
                     break;
                 case 80:
+                    // G80 clears the cycle words; a move with no new motion code is a rapid.
                     RadGC.P = 0;
                     RadGC.Q = 0;
                     RadGC.R = 0;
-                    break;
+                    goto default;
                 // G92 adds no motion. It queues an interrupt and clears LocationAdded, so
                 // RadGC_BlockEnd still stores the block as an interrupt or empty entry.
                 case 92:

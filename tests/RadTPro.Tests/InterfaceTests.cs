@@ -226,12 +226,18 @@ namespace RadTPro.Tests
             T.Tick += delegate { foreach (Form F in Application.OpenForms.Cast<Form>().Where(f => f != Interface.Platform).ToArray()) F.Close(); };
             T.Start();
             I.OpenFile(File("part2.nc", "G90\nG0 X10 Y10 Z5\nG81 X10 Y10 Z-5 R2 F200\nX30 Y10\nX30 Y30\nG80\nG0 X0 Y0 Z10\n"));
-            T.Stop();
             JalreRio.ToolPath P = Interface.SolteZa.MainPath;
             Assert.Equal(new[] { "Z-5", "Z5", "X30 Y10", "Z-5", "Z5", "X30 Y30", "Z-5", "Z5" }, P.BlockArray.Skip(3).Take(8).Select(b => b.Text));
             Assert.Equal(new double[] { 30, 10, -5 }, P.BlockArray[6].Location);
             Assert.True(P.BlockArray[6].Interrupt > 0 && P.BlockArray[7].Interrupt < 0);
             Assert.Equal(12, P.BlockCount);
+            // After G80 a move is one rapid, not another hole, and the feed from before the cycle comes back.
+            I.OpenFile(File("part3.nc", "G90\nG0 X10 Y10 Z5\nG1 F600\nG81 X10 Y10 Z-5 R2 F200\nG80\nX30 Y10\nG1 X40\n"));
+            T.Stop();
+            JalreRio.ToolPath.Blocks[] B = P.BlockArray.Take(P.BlockCount + 1).SkipWhile(b => b.Text != "G80").ToArray();
+            Assert.Equal(new[] { "G80", "X30 Y10", "G1 X40" }, B.Select(b => b.Text));
+            Assert.True(B[1].Interrupt < 0);
+            Assert.Equal(10, B[2].Velocity);
         }
 
         [Fact]
