@@ -29,7 +29,7 @@ namespace RadTPro
                     i = I.ZFormat.Length;
             // The font is fixed-width, so any string as long as the longest ZFormat gives the
             // column width.
-            SizeF S = CreateGraphics().MeasureString(".00000000000000000000".Substring(0, i), Font);
+            SizeF S = CreateGraphics().MeasureString(new string('0', i), Font);
             // A row is reserved for the title only when it is non-empty.
             int o = System.Math.Sign(myTitle.Length);
             // Rows are spaced evenly. With a height of 300, text 42 high and 2 axes plus a title,
@@ -73,7 +73,7 @@ namespace RadTPro
                 {
                     s = AD[i].ToString().Trim().ToUpper();
                     Items Z = new Items();
-                    if (Interface.SolteZa.MainPath.Axes[Z.Axis] == null) return;
+                    if (Interface.SolteZa.MainPath.Axes[Z.Axis] == null) { ItemsCount = 0; Item = null; return; }
                     // A numeric token is a 1-based axis number. Otherwise the first axis whose
                     // name appears in the token is used, and Axis stays 0 if none matches.
                     int.TryParse(s, out Z.Axis);
