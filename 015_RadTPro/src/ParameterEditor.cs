@@ -475,7 +475,7 @@ enum ValueTypes{String,Interger,Float,Double,Color,Link}
 				if(Axis1.Contains("X")&&Axis1.Contains("Y")&&Axis1.Contains("Z")&&Axis1.Contains("A")){
 					View.Add("X,Y,Z,A");
 				}
-				return Axis1.ToArray();
+				return View.ToArray();
 			}else{return null;}
 		case "[inport]":
 			ValueType=ValueTypes.Link;
@@ -641,9 +641,10 @@ enum ValueTypes{String,Interger,Float,Double,Color,Link}
 				double.TryParse(ValueBox.Text,NumberStyles.Float,
 				                Registry.Culture.NumberFormat,out WorkValue);
 				// Text that fails to parse leaves 0, which is range-checked and stored as "0".
-				// Convert.ToInt64 rounds halves to even (2.5 becomes 2) and throws
-				// OverflowException beyond the range of long.
-				long Limit=Convert.ToInt64(WorkValue);
+				// Convert.ToInt64 rounds halves to even (2.5 becomes 2). Values beyond the
+				// range of long are clamped to it.
+				long Limit=(WorkValue<long.MinValue||WorkValue>=long.MaxValue)?
+				           (WorkValue<0?long.MinValue:long.MaxValue):Convert.ToInt64(WorkValue);
 				if((Limit<myMinValue)||(Limit>myMaxValue)){
 					MessageBox.Show(_OutOfRange+"\r{ "+myMinValue.ToString()+" ... "+
 					                myMaxValue.ToString()+" }");
