@@ -516,8 +516,8 @@ namespace RadTPro
         {
             myFocus = -1;
             myView = -1;
-            // One wheel notch reports 120, so Value is 1 per notch; the step is |Value| * 1.1,
-            // which for a single notch is a 10% change.
+            // One wheel notch reports 120, so Value is 1 per notch; the step is |Value| * 1.1 for a
+            // notch or more, and 1 + |Value| * 0.1 below that, so a single notch is a 10% change.
             Zoomming(e.Delta / 120.0f);
         }
         private void Zoomming(float Value)
@@ -526,11 +526,11 @@ namespace RadTPro
             {
                 // Zoom is the camera distance, so zooming in grows it; it is clamped between 0.1%
                 // and 50% of MaxHV so the path stays inside the near and far clip planes.
-                Zoom = (float)(Math.Min(Zoom * (Math.Abs(Value) * 1.1f), 0.5f * MaxHV));
+                Zoom = (float)(Math.Min(Zoom * ZoomFactor(Value), 0.5f * MaxHV));
             }
             else
             {
-                Zoom = (float)(Math.Max(Zoom / (Math.Abs(Value) * 1.1f), 0.001f * MaxHV));
+                Zoom = (float)(Math.Max(Zoom / ZoomFactor(Value), 0.001f * MaxHV));
             }
             SetView();
             // The pointer and reference crosses are sized from Zoom, so they are rebuilt to keep
@@ -541,6 +541,11 @@ namespace RadTPro
 
         #endregion
         #region --- Public method ---
+        private static float ZoomFactor(float Value)
+        {
+            float A = Math.Abs(Value);
+            return A >= 1 ? A * 1.1f : 1 + A * 0.1f;
+        }
         static public Color[] Colors { get; set; }
         public int SelectedBlock
         {
@@ -1793,7 +1798,6 @@ namespace RadTPro
                             }
                             else
                             {
-                                Printing = false;
                                 // The first cut vertex is a copy of the current position in the
                                 // cut color, so the color switches exactly where cutting begins.
                                 if (!Printed)
