@@ -67,6 +67,7 @@ namespace RadTPro
             }
             BackgroundImage = b;
             Slider.Size = new Size(Width, Convert.ToInt32(BH));
+            Slider.Top = Convert.ToInt32(myIValue * myMoveStep);
         }
 
         public string TextFormat { get; set; }
@@ -233,10 +234,10 @@ namespace RadTPro
                     Value += myStep;
                     break;
                 case Keys.PageUp:
-                    Value = myStages;
+                    Value = myMax;
                     break;
                 case Keys.PageDown:
-                    Value = 0;
+                    Value = myMin;
                     break;
                 default:
                     break;
