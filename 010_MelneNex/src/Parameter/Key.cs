@@ -164,7 +164,7 @@ namespace MelneNex.Parameter
       {
         // Shows up to twelve decimals with trailing zeros dropped, so 2.50 shows as "2.5" and 3.0
         // as "3".
-        case BaseType.Double: return Convert.ToDouble( myValue ).ToString( "0.############", Manager.Culture );
+        case BaseType.Double: return Convert.ToDouble( myValue ).ToString( Manager.DoubleFormat, Manager.Culture );
         case BaseType.Int: return Convert.ToInt32( myValue ).ToString( Manager.Culture );
         case BaseType.Bool: return Convert.ToBoolean( myValue ).ToString( Manager.Culture );
         default: return Convert.ToString( myValue, Manager.Culture );
@@ -312,7 +312,7 @@ namespace MelneNex.Parameter
           case BaseType.Double:
             {
               double Val = Convert.ToDouble( Value );
-              Registry.SetValue( Name, Val.ToString( "0.############", Manager.Culture ) );
+              Registry.SetValue( Name, Val.ToString( Manager.DoubleFormat, Manager.Culture ) );
               break;
             }
           case BaseType.Bool:
