@@ -1,4 +1,4 @@
-''' <summary>Issue 9: jog, references, home, feed, router panel, Z detector and the timer, on the stand-in.</summary>
+''' <summary>Jog, references, home, feed, router panel, Z detector and the timer, on the stand-in.</summary>
 Public Class MachineTests
 
     Private Shared Sub Incremental(ByVal F As MainForm, ByVal Value As Boolean)

@@ -1,4 +1,4 @@
-''' <summary>Issue 8: File, Edit, View, Zoom and Help.</summary>
+''' <summary>File, Edit, View, Zoom and Help.</summary>
 Public Class MenuTests
     Private Const Square As String = "G90" & vbLf & "G0X5Y5" & vbLf & "G1X15Y5F600" & vbLf & "G1X15Y35" & vbLf & "G0X0Y0" & vbLf & "M30"
 

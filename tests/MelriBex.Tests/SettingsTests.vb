@@ -1,4 +1,4 @@
-''' <summary>Issue 10: the settings menu, security and SystemSettingForm.</summary>
+''' <summary>The settings menu, security and SystemSettingForm.</summary>
 Public Class SettingsTests
 
     ''' <summary>Clicks the Settings menu item and answers the dialog it opens with A.</summary>

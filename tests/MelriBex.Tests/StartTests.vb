@@ -1,4 +1,4 @@
-''' <summary>Issue 7: the start, a file named for loading, and the activation check.</summary>
+''' <summary>The start, a file named for loading, and the activation check.</summary>
 Public Class StartTests
 
     <Fact>
