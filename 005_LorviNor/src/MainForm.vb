@@ -37,7 +37,7 @@ Public Class MainForm
   Private Jump As Single
   Private Code As TextWriter
   Private ZoomX, ZoomY As Integer
-  Private XXX, YYY As Integer
+  Private MouseX, MouseY As Integer
   Private InsideImage As Boolean
 
   Private Sub MainForm_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
@@ -733,8 +733,8 @@ Public Class MainForm
 
   Private Sub ImageBox_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ImageBox.MouseDown
     If e.Button = Windows.Forms.MouseButtons.Left Then
-      XXX = e.X
-      YYY = e.Y
+      MouseX = e.X
+      MouseY = e.Y
     End If
   End Sub
 
@@ -885,10 +885,10 @@ Public Class MainForm
       ImageBox.Cursor = Cursors.Hand
       ' The offset is subtracted because the paint translation subtracts ZoomX, so the drawing
       ' follows the mouse.
-      ZoomX -= (e.X - XXX)
-      XXX = e.X
-      ZoomY -= (e.Y - YYY)
-      YYY = e.Y
+      ZoomX -= (e.X - MouseX)
+      MouseX = e.X
+      ZoomY -= (e.Y - MouseY)
+      MouseY = e.Y
       ImageBox.Refresh()
     End If
   End Sub

@@ -10,8 +10,8 @@ Partial Public Class DXFEditForm
     Private ViewScale As Single = 1!
     Private ViewOriginX As Single
     Private ViewOriginY As Single
-    Private XXX As Integer
-    Private YYY As Integer
+    Private MouseX As Integer
+    Private MouseY As Integer
     Private CanMove As Boolean
     Private Zoom As Single = 1!
     Private Objects() As Object
@@ -383,8 +383,8 @@ Partial Public Class DXFEditForm
     End Sub
 
     Private Sub PreView_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PreView.MouseDown
-        XXX = e.X
-        YYY = e.Y
+        MouseX = e.X
+        MouseY = e.Y
         CanMove = False
     End Sub
 
@@ -481,13 +481,13 @@ Partial Public Class DXFEditForm
             Case Windows.Forms.MouseButtons.Right
                 ' Panning waits until a right drag has moved more than 4 pixels, so a simple right
                 ' click does not move the view.
-                If Math.Abs(e.X - XXX) > 4 Or Math.Abs(e.Y - YYY) > 4 Then CanMove = True
+                If Math.Abs(e.X - MouseX) > 4 Or Math.Abs(e.Y - MouseY) > 4 Then CanMove = True
                 If CanMove Then
                     PreView.Cursor = Cursors.Hand
-                    ViewOriginX += e.X - XXX
-                    XXX = e.X
-                    ViewOriginY += e.Y - YYY
-                    YYY = e.Y
+                    ViewOriginX += e.X - MouseX
+                    MouseX = e.X
+                    ViewOriginY += e.Y - MouseY
+                    MouseY = e.Y
                 End If
         End Select
     End Sub

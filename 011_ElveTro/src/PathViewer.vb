@@ -27,7 +27,7 @@ Public Class PathViewer
     Private SeperateColor As Pen = Pens.LimeGreen
     Private UnknownColor As Pen = Pens.Red
     Private K, KIX, KIY, KIZ, KJX, KJY, KJZ, KIXP, KIYP, KIZP, KJXP, KJYP, KJZP As Single
-    Private XXX, YYY As Integer
+    Private MouseX, MouseY As Integer
     Private AXY, AZ As Single
     Private OX, OY As Integer
     Private RX, RY, RZ As Single
@@ -349,7 +349,7 @@ Public Class PathViewer
 
     Private Sub Me_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         MouseDownValue = True
-        XXX = e.X : YYY = e.Y
+        MouseX = e.X : MouseY = e.Y
         Me.Focus()
     End Sub
 
@@ -608,11 +608,11 @@ Public Class PathViewer
     End Function
 
     Private Sub Me_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
-        If MouseDownValue AndAlso XXX <> e.X AndAlso YYY <> e.Y Then
+        If MouseDownValue AndAlso MouseX <> e.X AndAlso MouseY <> e.Y Then
             ' Release stays False until mouse-up, so SetPointer, SelectedBlock and Refresh do not
             ' rebuild the cache mid-drag.
             Release = False
-            Dim DX As Single = e.X - XXX, DY As Single = e.Y - YYY
+            Dim DX As Single = e.X - MouseX, DY As Single = e.Y - MouseY
             Select Case e.Button
                 Case MouseButtons.Right
                     '   drag
@@ -649,7 +649,7 @@ Public Class PathViewer
                         BackgroundImage = Nothing
                     End If
             End Select
-            XXX = e.X : YYY = e.Y
+            MouseX = e.X : MouseY = e.Y
         Else
             ' Reported only in the top view, where KIX = K and KJY = -K. E.g. K = 2, OX = 100, e.X
             ' = 140 gives X = 20. The Y sign flips because +Y is drawn upward, and the work offset

@@ -166,9 +166,9 @@ namespace RadTPro {
       if (ListCount >= 0) ListCount = Math.Min(Lines, myBlockCount);
     }
 
-    int YYY;
+    int MouseY;
     private void Slider_MouseDown(object sender, MouseEventArgs e) {
-      YYY = e.Y;
+      MouseY = e.Y;
       MouseMoved = false;
     }
 
@@ -179,7 +179,7 @@ namespace RadTPro {
         MouseMoved = true;
         // e.Y is relative to the Slider, which moves with Value, so the offset from the grab point
         // shrinks as the slider catches up.
-        Value += Convert.ToInt32(Math.Truncate((double)((e.Y - YYY) / myMoveStep)));
+        Value += Convert.ToInt32(Math.Truncate((double)((e.Y - MouseY) / myMoveStep)));
       }
     }
 

@@ -52,7 +52,7 @@ namespace RadTPro
 
         Tabs[] Tab = new Tabs[32], StaticTab;
         Tabs myActiveTab, ActiveTab0 = new Tabs { Index = -1 }, LastActiveTab;
-        int TabCount, Row, Column, TabWidth, TabHeight, ECX, ECY, ECW, ECH, myGrid = 4, T2S, XXX, YYY;
+        int TabCount, Row, Column, TabWidth, TabHeight, ECX, ECY, ECW, ECH, myGrid = 4, T2S, MouseX, MouseY;
         float LX, LY;
         TabAlignment TabAlign;
         Size TabButtonSize;

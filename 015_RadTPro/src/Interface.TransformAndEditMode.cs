@@ -677,8 +677,8 @@ namespace RadTPro
             }
             // Offsets since mouse-down are snapped to 1/myGrid blocks; e.g. myGrid 4, 50 px with
             // BlockWidth 40 gives round(5) / 4 = 1.25.
-            float X = (float)Convert.ToInt32(myGrid * (e.X - XXX) / BlockWidth) / myGrid;
-            float Y = (float)Convert.ToInt32(myGrid * (e.Y - YYY) / BlockHeight) / myGrid;
+            float X = (float)Convert.ToInt32(myGrid * (e.X - MouseX) / BlockWidth) / myGrid;
+            float Y = (float)Convert.ToInt32(myGrid * (e.Y - MouseY) / BlockHeight) / myGrid;
             float Min = 1f / myGrid;
             // The registry is written only when the snapped offset changes, not for every pixel.
             if (X != LX | Y != LY)
@@ -757,7 +757,7 @@ namespace RadTPro
         private void EditControl_MouseDown(object sender, MouseEventArgs e)
         {
             MouseDown = true;
-            XXX = e.X; YYY = e.Y;
+            MouseX = e.X; MouseY = e.Y;
             // Drag offsets restart from the press point; Pan keeps the zone found by the last
             // mouse move.
             LX = 0f; LY = 0f;

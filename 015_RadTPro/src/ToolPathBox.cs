@@ -72,7 +72,7 @@ namespace RadTPro
         Cordinates Cordinate = new Cordinates(Cordinates.Axes.XY, -1);
 
 
-        int YY, XX;
+        int MouseY, MouseX;
         private string myViewType = "XY";
         private int myViewAxis1 = 1, myViewAxis2 = -1, myViewAxis3 = -1;
         private int myViewAxis0 = 0;
@@ -440,8 +440,8 @@ namespace RadTPro
         {
             MouseDowned = true;
             ShowButtons(true);
-            XX = e.X;
-            YY = e.Y;
+            MouseX = e.X;
+            MouseY = e.Y;
         }
 
         public void SetTitle(int Index, string Text)
@@ -452,7 +452,7 @@ namespace RadTPro
         {
             // Some systems send MouseMove with no movement; the check stops those from showing the
             // buttons and restarting their hide timer.
-            if (XX != e.X || YY != e.Y)
+            if (MouseX != e.X || MouseY != e.Y)
             {
                 if (!Inside)
                 {
@@ -464,12 +464,12 @@ namespace RadTPro
                     {
                         // A right drag turns the view; Horizon is held between the front and top
                         // views so the camera never goes under the table or past straight down.
-                        Horizon += 0.005f * (e.Y - YY);
+                        Horizon += 0.005f * (e.Y - MouseY);
                         if (Horizon < ViewFront)
                             Horizon = ViewFront;
                         if (Horizon > ViewTop)
                             Horizon = ViewTop;
-                        Vertical += 0.005f * (e.X - XX);
+                        Vertical += 0.005f * (e.X - MouseX);
                         myView = -1;
                         SetView();
                         Focus();
@@ -478,17 +478,17 @@ namespace RadTPro
                     {
                         // A left drag pans; the pixel step is scaled by Zoom over the larger side,
                         // so the picture follows the mouse about the same at any zoom.
-                        float XXX = 0.7f * Zoom / Math.Max(Width, Height);
-                        myTX += XXX * (e.X - XX);
-                        myTY -= XXX * (e.Y - YY);
+                        float PanScale = 0.7f * Zoom / Math.Max(Width, Height);
+                        myTX += PanScale * (e.X - MouseX);
+                        myTY -= PanScale * (e.Y - MouseY);
                         myFocus = -1;
                         myView = -1;
                         SetView();
                     }
                 }
             }
-            XX = e.X;
-            YY = e.Y;
+            MouseX = e.X;
+            MouseY = e.Y;
         }
 
         public int ShowTime { get; set; }

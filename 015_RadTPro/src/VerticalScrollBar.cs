@@ -107,7 +107,7 @@ namespace RadTPro
 
         private void Slider_MouseDown(object sender, MouseEventArgs e)
         {
-            YYY = e.Y;
+            MouseY = e.Y;
             MouseMoved = false;
         }
 
@@ -118,14 +118,14 @@ namespace RadTPro
                 MouseMoved = true;
                 // Whole stages dragged since the press. Truncation toward zero ignores a partial
                 // stage in either direction.
-                JumpValue(Convert.ToInt32(Math.Truncate((e.Y - YYY) / myMoveStep)));
+                JumpValue(Convert.ToInt32(Math.Truncate((e.Y - MouseY) / myMoveStep)));
             }
         }
 
         public delegate void ValueChangedEvent(VerticalScrollBar sender, double Value);
         public event ValueChangedEvent ValueChanged;
 
-        private int YYY;
+        private int MouseY;
         private double myMin;
         private double myMax;
         private double myStep = 1;

@@ -285,14 +285,14 @@ namespace MelneNex.Controls
             if (!Inside) Invalidate();
         }
 
-        int XXX, YYY;
+        int MouseX, MouseY;
 
         private void ImageView_MouseDown(object sender, MouseEventArgs e)
         {
             // Drag anchor; each move scrolls by the distance since the anchor, and the anchor
             // advances only on an axis that scrolled.
-            XXX = e.X;
-            YYY = e.Y;
+            MouseX = e.X;
+            MouseY = e.Y;
         }
 
         private void ImageView_MouseMove(object sender, MouseEventArgs e)
@@ -301,13 +301,13 @@ namespace MelneNex.Controls
             {
                 if (HS.Enabled)
                 {
-                    HS.Value = Math.Min(Math.Max(HS.Value - e.X + XXX, 0), HS.Maximum);
-                    XXX = e.X;
+                    HS.Value = Math.Min(Math.Max(HS.Value - e.X + MouseX, 0), HS.Maximum);
+                    MouseX = e.X;
                 }
                 if (VS.Enabled)
                 {
-                    VS.Value = Math.Min(Math.Max(VS.Value - e.Y + YYY, 0), VS.Maximum);
-                    YYY = e.Y;
+                    VS.Value = Math.Min(Math.Max(VS.Value - e.Y + MouseY, 0), VS.Maximum);
+                    MouseY = e.Y;
                 }
             }
         }
