@@ -179,7 +179,7 @@ namespace RadTPro {
         MouseMoved = true;
         // e.Y is relative to the Slider, which moves with Value, so the offset from the grab point
         // shrinks as the slider catches up.
-        Value += Convert.ToInt32(Math.Truncate((double)((e.Y - MouseY) / myMoveStep)));
+        Value += Convert.ToInt32(Math.Truncate((e.Y - MouseY) / myMoveStep));
       }
     }
 

@@ -526,11 +526,11 @@ namespace RadTPro
             {
                 // Zoom is the camera distance, so zooming in grows it; it is clamped between 0.1%
                 // and 50% of MaxHV so the path stays inside the near and far clip planes.
-                Zoom = (float)(Math.Min(Zoom * ZoomFactor(Value), 0.5f * MaxHV));
+                Zoom = Math.Min(Zoom * ZoomFactor(Value), 0.5f * MaxHV);
             }
             else
             {
-                Zoom = (float)(Math.Max(Zoom / ZoomFactor(Value), 0.001f * MaxHV));
+                Zoom = Math.Max(Zoom / ZoomFactor(Value), 0.001f * MaxHV);
             }
             SetView();
             // The pointer and reference crosses are sized from Zoom, so they are rebuilt to keep
