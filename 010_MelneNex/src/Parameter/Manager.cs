@@ -745,7 +745,7 @@ namespace MelneNex.Parameter
         }
         private static string RegEscape(string Text)
         {
-            return Text == null ? Text : Text.Replace("\\", "\\\\").Replace("\"", "\\\"");
+            return Text.Replace("\\", "\\\\").Replace("\"", "\\\"");
         }
     }
 }
