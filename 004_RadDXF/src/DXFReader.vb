@@ -73,6 +73,14 @@ Public Class DXFReader
         Pack.V = V.Trim.ToUpper
         Return Pack
     End Function
+    ''' <summary>
+    ''' Converts a parametric ellipse angle in degrees to the true angle in degrees that AddArc
+    ''' expects, keeping the same number of whole turns.
+    ''' </summary>
+    Private Shared Function EllipseAngle(ByVal T As Double, ByVal D As Double) As Double
+        Dim A As Double = Atan2(D * Sin(T / CR), Cos(T / CR)) * CR
+        Return A + Round((T - A) / 360) * 360
+    End Function
     Dim vFileName As String = ""
     Public ReadOnly Property FileName() As String
         Get
@@ -143,9 +151,10 @@ Public Class DXFReader
                                                 If PolylineOnly Then Exit Do
                                                 GP.Reset()
                                                 ' Control points are taken four at a time as
-                                                ' separate cubic Bezier segments, so the count is
-                                                ' expected to be a multiple of 4.
-                                                For j As Integer = 0 To g.GetUpperBound(0) Step 4
+                                                ' separate cubic Bezier segments when the count is
+                                                ' a multiple of 4; otherwise the segments share
+                                                ' their end points, as in 3n + 1 points.
+                                                For j As Integer = 0 To g.GetUpperBound(0) - 3 Step If(g.Length Mod 4 = 0, 4, 3)
                                                     ' A segment whose inner control points coincide with
                                                     ' its ends is straight, so it is added as a line.
                                                     If g(j) = g(j + 1) AndAlso _
@@ -186,9 +195,8 @@ Public Class DXFReader
                                                 Dim Max As Integer = Val(Pack.V)
                                                 ReDim p(Max) : ReDim b(Max)
                                             Case 70
-                                                ' Only a flag value of exactly 1 marks the polyline
-                                                ' as closed.
-                                                C = Val(Pack.V) = 1
+                                                ' Bit 1 of the flag marks the polyline as closed.
+                                                C = (CInt(Val(Pack.V)) And 1) = 1
                                             Case 0
                                                 ' A closed polyline repeats its first vertex so the
                                                 ' last segment is drawn.
@@ -289,6 +297,7 @@ Public Class DXFReader
                                                 ' back by the axis angle.
                                                 C = New PointF(C.X * ACos + C.Y * ASin, _
                                                     -C.X * ASin + C.Y * ACos)
+                                                T1 = EllipseAngle(T1, D) : T2 = EllipseAngle(T2, D)
                                                 GP.AddArc(C.X - PR.X, C.Y - PR.Y, PR.X * 2, PR.Y * 2, _
                                                     CSng(T2), CSng(IIf(T1 < T2, T1 + 360 - T2, T1 - T2)))
                                                 GP.Transform(New Matrix(ACos, ASin, -ASin, ACos, 0, 0))
@@ -417,6 +426,7 @@ Public Class DXFReader
                                                 GP.Reset()
                                                 ' The fifth point repeats the first corner so the
                                                 ' outline closes.
+                                                Dim Q As PointF = P(2) : P(2) = P(3) : P(3) = Q
                                                 P(4) = P(0)
                                                 GP.AddLines(P)
                                                 GP.Flatten(Matrix, Flatten)
@@ -472,24 +482,24 @@ Public Class DXFReader
                                     Array.Reverse(c) : Dim k As Integer = c.Length
                                     Array.Resize(c, b.Length + k - 1)
                                     Array.Copy(b, 1, c, k, b.Length - 1)
-                                    ' j is not advanced after a merge because RemoveAt moves the
-                                    ' next path into slot j.
-                                    aa = ad : b = c : Objects(n) = c : Objects.RemoveAt(j)
+                                    ' j restarts after a merge so earlier candidates are checked
+                                    ' against the new ends.
+                                    aa = ad : b = c : Objects(n) = c : Objects.RemoveAt(j) : j = n + 1
                                 ElseIf aa = ad Then
                                     Dim k As Integer = c.Length
                                     Array.Resize(c, b.Length + k - 1)
                                     Array.Copy(b, 1, c, k, b.Length - 1)
-                                    aa = ac : b = c : Objects(n) = c : Objects.RemoveAt(j)
+                                    aa = ac : b = c : Objects(n) = c : Objects.RemoveAt(j) : j = n + 1
                                 ElseIf ab = ac Then
                                     Dim k As Integer = b.Length
                                     Array.Resize(b, k + c.Length - 1)
                                     Array.Copy(c, 1, b, k, c.Length - 1)
-                                    ab = ad : Objects(n) = b : Objects.RemoveAt(j)
+                                    ab = ad : Objects(n) = b : Objects.RemoveAt(j) : j = n + 1
                                 ElseIf ab = ad Then
                                     Array.Reverse(c) : Dim k As Integer = b.Length
                                     Array.Resize(b, k + c.Length - 1)
                                     Array.Copy(c, 1, b, k, c.Length - 1)
-                                    ab = ac : Objects(n) = b : Objects.RemoveAt(j)
+                                    ab = ac : Objects(n) = b : Objects.RemoveAt(j) : j = n + 1
                                 Else
                                     j += 1
                                 End If
@@ -501,6 +511,8 @@ Public Class DXFReader
                 RaiseEvent EndOfFile()
             End If
         Catch ex As Exception
+        Finally
+            If File IsNot Nothing Then File.Close()
         End Try
     End Sub
 End Class

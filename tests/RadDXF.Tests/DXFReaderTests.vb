@@ -74,6 +74,27 @@ Public Class DXFReaderTests
     End Sub
 
     <Fact>
+    Public Sub OpenFile_ReadsSharedEndSplinesSolidsEllipseArcsAndFlaggedClosedPolylines()
+        ' Seven control points are two cubic segments sharing the fourth; the entities after it are
+        ' still read. SOLID stores its third and fourth corners swapped. Parameter 45 degrees lies at
+        ' (7.07, 3.54) on an ellipse of half axes 10 and 5. Flag 129 is closed with linetype
+        ' generation.
+        Open("0 SPLINE 73 7 10 0 20 0 10 0 20 10 10 10 20 10 10 10 20 0 10 10 20 -10 10 20 20 -10 10 20 20 0" &
+             " 0 SOLID 10 100 20 0 11 110 21 0 12 100 22 10 13 110 23 10" &
+             " 0 ELLIPSE 10 200 20 0 11 10 21 0 40 0.5 41 0 42 0.785398" &
+             " 0 LWPOLYLINE 90 3 70 129 10 300 20 0 10 310 20 0 10 310 20 10" &
+             " 0 LINE 10 400 20 0 11 410 21 0")
+        Assert.True(Ended)
+        Assert.Equal(5, Reader.Objects.Count)
+        Assert.InRange(Points(0).Max(Function(P) P.Y), 7.49F, 7.51F)
+        Assert.InRange(Points(0).Min(Function(P) P.Y), -7.51F, -7.49F)
+        Assert.Equal("100,0 100,10 110,10 110,0 100,0", Text(Points(1)))
+        Near(207.07, 3.54, Points(2)(0))
+        Near(210, 0, Points(2)(Points(2).Length - 1))
+        Assert.Equal("300,0 310,10 310,0 300,0", Text(Points(3)))
+    End Sub
+
+    <Fact>
     Public Sub OpenFile_MissingFileEndsSilentlyWithoutEndOfFile()
         Reader.OpenFile(Path.Combine(Path.GetTempPath(), "no-such-file.dxf"))
         Assert.False(Ended)
