@@ -82,6 +82,7 @@ Partial Public Class DXFEditForm
         For i = 0 To Objects.Length - 1
             If OChecked(i) Then Count += Objects(i).length
         Next
+        If Count = 0 Then Exit Sub
         Dim Checks(Count - 1) As Boolean
         Dim NewIn(Count - 1) As PointF
         Dim Index As Integer
@@ -128,7 +129,7 @@ Partial Public Class DXFEditForm
                     ' The signed turn uses the acos of the dot product for size and the cross
                     ' product for sign. Going from (1,0) to (0,1) gives -90.
                     Dim CPA0 As Double = 180 / Math.PI * Math.Acos(DX * Cos0 + DY * Sin0) *
-                        Math.Sign(DX * Sin0 - DY * Cos0)
+                        If(DX * Sin0 - DY * Cos0 < 0, -1, 1)
                     Cos0 = DX
                     Sin0 = DY
                     CPA += CPA0

@@ -28,7 +28,15 @@ Public Class MenuTests
         Later(Sub() F.LoadFile(Dxf))
         Dim Editor As DXFEditForm = Dialog(Of DXFEditForm)(Sub(D) Return)
         Wait(Function() Editor.OkButton.Enabled)
-        UI(Sub() Editor.OkButton.PerformClick())
+        ' With polylines only the file has no stage, and OK does nothing; with all shapes again it
+        ' makes the path.
+        UI(Sub()
+               Editor.Polyline.Checked = True
+               Editor.OkButton.PerformClick()
+               Assert.True(Editor.Visible)
+               Editor.Polyline.Checked = False
+               Editor.OkButton.PerformClick()
+           End Sub)
         Wait(Function() F.RPC.MainPath.Count > 3)
         Assert.Equal(New SizeF(50, 30), Size(F))
         UI(Sub() Assert.EndsWith("part.dxf", F.NavigatorGroup.Text))
