@@ -26,7 +26,6 @@ Public Class LineNumberForm
     ''' and "abc" gives 0; OK is enabled only for a positive result.
     ''' </summary>
     Private Sub LineNumberValue_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LineNumberValue.TextChanged
-        GCodeLineNumber = Val(LineNumberValue.Text)
-        OkButton.Enabled = (GCodeLineNumber > 0)
+        OkButton.Enabled = (Val(LineNumberValue.Text) > 0)
     End Sub
 End Class
