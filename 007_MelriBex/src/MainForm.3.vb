@@ -386,7 +386,7 @@ Partial Public Class MainForm
 			Status.Limit = 0 : LimitSignal.Enabled = False
 		End If
 		'Check Emergency
-		EmergencyChanged = ((Status.EmergencyPin And I) <> CInt(Status.Emerg))
+		EmergencyChanged = (((Status.EmergencyPin And I) <> 0) <> Status.Emerg)
 		Act1 = Act1 Or EmergencyChanged
 		If Status.EmergencyAlarmEnabled Then
 			Status.Emerg = (Status.EmergencyPin And I) <> 0
@@ -660,8 +660,9 @@ Partial Public Class MainForm
 						End If
 				End Select
 				If O.S <> 0 Then SetAnalog(O.S)
-				If O.M8 Then RPC.OutPortPins(0, Status.OutFloodCoolant) : RPC.RunXYZ(RunDirection)
-				If O.M9 Then RPC.OutPortPins(Status.OutFloodCoolant, 0) : RPC.RunXYZ(RunDirection)
+				If O.M8 Then RPC.OutPortPins(0, Status.OutFloodCoolant)
+				If O.M9 Then RPC.OutPortPins(Status.OutFloodCoolant, 0)
+				If (O.M8 Or O.M9) AndAlso (O.OutOn Or O.OutOff) = 0 AndAlso Not (O.M3 Or O.M4 Or O.M5 Or RPC.TimerEnabled) Then RPC.RunXYZ(RunDirection)
 				If (O.OutOn Or O.OutOff) <> 0 Then
 					RPC.OutPortPins(O.OutOff, O.OutOn)
 					' With a delay, the timer resumes the run instead.
