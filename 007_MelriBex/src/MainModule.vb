@@ -432,14 +432,17 @@ Module MainModule
     End Sub
     Public Sub LoadSetting(ByVal FileName As String)
         Dim File As New StreamReader(FileName)
-        While Not File.EndOfStream
-            Dim Line As String = File.ReadLine
-            ' Only the text before the first "=" and the text up to the second "=" are used. A
-            ' line without "=" throws, and every value is stored back as a string.
-            Dim Arr() As String = Line.Split("=")
-            Setting.SetValue(Arr(0), Arr(1))
-        End While
-        File.Close()
+        Try
+            While Not File.EndOfStream
+                Dim Line As String = File.ReadLine
+                ' The text before the first "=" is the name and the rest of the line is the value. A
+                ' line without "=" throws, and every value is stored back as a string.
+                Dim Arr() As String = Line.Split(New Char() {"="c}, 2)
+                Setting.SetValue(Arr(0), Arr(1))
+            End While
+        Finally
+            File.Close()
+        End Try
     End Sub
 
     Public Sub RefreshSetting()
@@ -486,30 +489,31 @@ Module MainModule
         Try
             Dim C, S As String
             C = ""
-            Dim Reader As New XmlTextReader(New StreamReader(D))
-            ' No external resources such as DTDs are fetched while parsing.
-            Reader.XmlResolver = Nothing
-            While Reader.Read()
-                Select Case Reader.NodeType
-                    Case XmlNodeType.Element
-                        Dim Tag As String = Reader.Name
-                    Case XmlNodeType.Text
-                        C = Reader.Value
-                    ' Each closing name, title or description tag stores the most recent text into
-                    ' the current slot. A closing object tag moves to the next slot.
-                    Case XmlNodeType.EndElement
-                        S = Reader.Name
-                        If S = "object" Then
-                            DicCount += 1
-                        ElseIf S = "name" Then
-                            Dic(DicCount).Name = C
-                        ElseIf S = "title" Then
-                            Dic(DicCount).Title = C
-                        ElseIf S = "description" Then
-                            Dic(DicCount).Description = C
-                        End If
-                End Select
-            End While
+            Using Reader As New XmlTextReader(New StreamReader(D))
+                ' No external resources such as DTDs are fetched while parsing.
+                Reader.XmlResolver = Nothing
+                While Reader.Read()
+                    Select Case Reader.NodeType
+                        Case XmlNodeType.Element
+                            Dim Tag As String = Reader.Name
+                        Case XmlNodeType.Text
+                            C = Reader.Value
+                        ' Each closing name, title or description tag stores the most recent text
+                        ' into the current slot. A closing object tag moves to the next slot.
+                        Case XmlNodeType.EndElement
+                            S = Reader.Name
+                            If S = "object" Then
+                                DicCount += 1
+                            ElseIf S = "name" Then
+                                Dic(DicCount).Name = C
+                            ElseIf S = "title" Then
+                                Dic(DicCount).Title = C
+                            ElseIf S = "description" Then
+                                Dic(DicCount).Description = C
+                            End If
+                    End Select
+                End While
+            End Using
             ' After this line DicCount is the index of the last filled entry, which GetHelp uses
             ' as its loop bound.
             DicCount -= 1
