@@ -16,7 +16,6 @@ Public Class RemoteKeyForm
 
 
         'default values
-        OkButton.Enabled = False
 
         'FKey
         FKey.Items.Clear()
@@ -37,6 +36,8 @@ Public Class RemoteKeyForm
             If i = ShortcutModule.SharedKeyIndex Then FKey.SelectedIndex = FKey.Items.Count - 1
 
         Next i
+
+        OkButton.Enabled = False
 
         FKey.Focus()
 
