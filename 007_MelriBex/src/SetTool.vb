@@ -12,7 +12,7 @@ Public Class SetTool
                 enable = ToolChangerForm.Tools(v).Active
             End If
         ElseIf v > 0 Then
-            enable = ToolChangerForm.Tools(v).Active
+            enable = (v <= UBound(ToolChangerForm.Tools)) AndAlso ToolChangerForm.Tools(v).Active
         Else
             ' Without feedback, 0 (an empty box) means no tool and is always accepted.
             enable = True
@@ -22,7 +22,7 @@ Public Class SetTool
 
     Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK.Click
         CheckTimer.Enabled = False
-        ToolChangerForm.CurrentTool = CInt(Val(ToolNumber.Text))
+        ToolChangerForm.CurrentTool = CInt(Math.Abs(Val(ToolNumber.Text)))
         Me.Close()
     End Sub
 
