@@ -73,7 +73,7 @@ Public Class ShortcutSettingForm
         Status.HotkeyEnabled = KeyboardEnabled.Checked
         SaveHotkeySetting()
         Setting.Flush()
-        SettingForm_Load(Nothing, Nothing)
+        SetKeyboardHotkey()
     End Sub
 
 
