@@ -34,7 +34,9 @@ Public NotInheritable Class SplashForm
         If Not ShowVersion Then Return
         With e.Graphics
             .SmoothingMode = Drawing.Drawing2D.SmoothingMode.AntiAlias
-            .DrawString(Version, Font, New Pen(Color.FromArgb(255, 225, 225, 225)).Brush, 194, 155)
+            Using VersionBrush As New SolidBrush(Color.FromArgb(255, 225, 225, 225))
+                .DrawString(Version, Font, VersionBrush, 194, 155)
+            End Using
         End With
     End Sub
 
