@@ -36,6 +36,7 @@ Public Class GCodeList
                 PB.Enabled = True
                 PB.Visible = True
                 ListScroll.Enabled = APath.Count > ListRows
+                Update()
             End If
         End Set
         Get
@@ -80,7 +81,7 @@ Public Class GCodeList
         For I = 0 To 15
             Brush(I) = SystemBrushes.ControlText
         Next
-        Brush(0) = SystemBrushes.ControlText
+        Brush(0) = NormalColor
         Brush(1) = Brushes.Violet
         Brush(2) = Brushes.Red
         Brush(3) = Brushes.Red
@@ -196,6 +197,9 @@ Public Class GCodeList
             Case Windows.Forms.MouseButtons.Left, Windows.Forms.MouseButtons.Right
                 ' Integer division gives the row. With TextH 16 and Y 40 this is row 2, block
                 ' TopLine+2, clamped to 1..Count.
+                If APath Is Nothing Then
+                    Exit Sub
+                End If
                 Dim I As Integer = TopLine + e.Y \ TextH
                 ''  
                 SetSelectedBlock(Math.Max(Math.Min(I, APath.Count), 1), True)
@@ -235,6 +239,7 @@ Public Class GCodeList
         If SelectedBlockValue <> Block Then
             SelectedBlockValue = Block
             ListScroll.Value = Block
+            PB.Invalidate()
             RaiseEvent SelectedBlockChanged(SelectedBlockValue, Scrolled)
         End If
     End Sub
@@ -296,8 +301,9 @@ Public Class GCodeList
     End Sub
 
     Private Sub GCodeList_ForeColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ForeColorChanged
-        NormalColor = New Pen(ForeColor, 0).Brush
+        NormalColor = New SolidBrush(ForeColor)
         SetColor()
+        PB.Invalidate()
     End Sub
 
 

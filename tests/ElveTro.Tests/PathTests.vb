@@ -151,7 +151,7 @@ Public Class PathTests
             P.EndOfPath()
             Dim L As New GCodeList, Selected As Integer
             F.ClientSize = New Size(400, 260) : L.Size = New Size(349, 195) : F.Controls.Add(L) : F.Show()
-            L.ActivePath = P : L.Update()
+            L.ActivePath = P
             AddHandler L.SelectedBlockChanged, Sub(Index, Scrolled) Selected = Index
             L.SelectedBlock = 30
             Assert.Equal(30, Selected)
