@@ -419,7 +419,7 @@ Public Class Path
             FLength -= FData(TI) : FFollower += 1
             ' Using up more than 1024 entries means the ring has wrapped. Length 1 is returned as
             ' the signal, with no position.
-            If FFollower > MaxCount Then Result.Length = 1 : Exit Function
+            If FFollower > MaxCount Then Result.Length = 1 : Return Result
         Loop
         Result.Velocity = FDataV(TI) : Dim IMinorIndex As Single
         If RunDirection = Driver.RunDirectionFlags.Forward Then
