@@ -103,8 +103,8 @@ Module USBModule
 
 
     ''' <summary>
-    ''' Returns False only when a driver step fails. The matching handle is then set to 0, so OnLine
-    ''' or RemoteOnLine reports False.
+    ''' Returns False when a driver step fails or the driver cannot be called. A failed step closes
+    ''' the device and sets the matching handle to 0, so OnLine or RemoteOnLine reports False.
     ''' </summary>
     Public Function FT_Initialize(ByVal Device As Driver.DeviceType) As Boolean
         Try
@@ -154,12 +154,14 @@ Module USBModule
             End Select
             Return True
         Catch e As Exception
-            Return True
+            Return False
         End Try
 FT_Initialize_Error:
+        If FT_Handle <> 0 Then FT_Close(FT_Handle)
         FT_Handle = 0
         Return False
 Remote_FT_Initialize_Error:
+        If RemoteFT_Handle <> 0 Then FT_Close(RemoteFT_Handle)
         RemoteFT_Handle = 0
         Return False
     End Function
