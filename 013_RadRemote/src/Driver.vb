@@ -236,7 +236,7 @@ Public Class Driver
                     ' This is a Z+ jog combined with another key, found at ZC(Temp - 31); e.g. 33
                     ' gives ZC(2) = Reference. The companion key-down is raised only when no key
                     ' is held.
-                    Case 31 To 46
+                    Case 31 To 45
                         If CNZ Then
                             RaiseEvent KeyUp(GroupID, Keys.Jog_ZN) : CNZ = False
                         End If
@@ -247,7 +247,7 @@ Public Class Driver
                             KeyCode = ZC(Temp - 31) : RaiseEvent KeyDown(GroupID, KeyCode)
                         End If
                     ' This is the same as above but with Z-; e.g. 50 gives ZC(2) = Reference.
-                    Case 48 To 63
+                    Case 48 To 62
                         If CPZ Then
                             RaiseEvent KeyUp(GroupID, Keys.Jog_ZP) : CPZ = False
                         End If

@@ -66,8 +66,9 @@ Public Class DriverTests
 
     <Fact>
     Public Sub PressesZWithAnotherKey()
-        ' 97 = group A, 33: Z+ with Reference; Z- alone (47) releases both; then all released.
-        Press("97 111 0", "Up A Jog_ZN")
+        ' 110 = group A, 46: Z+ with no key in the table, is passed over. 97 = group A, 33: Z+ with
+        ' Reference; Z- alone (47) releases both; then all released.
+        Press("110 97 111 0", "Up A Jog_ZN")
         Assert.Equal({"Down A Jog_ZP", "Down A Reference", "Up A Jog_ZP", "Up A Reference", "Down A Jog_ZN", "Up A Jog_ZN"}, Log.Skip(1).ToArray)
     End Sub
 
