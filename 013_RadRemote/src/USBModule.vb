@@ -97,6 +97,7 @@ Module USBModule
             FT_Status = FT_ResetDevice(portHandle)
             If (FT_Status <> FT_OK) Then
                 FT_Initialize = FT_Status
+                FT_Close(portHandle)
                 Exit Function
             End If
             ' Mask 1 Or 2 = 3 clears both the receive and transmit buffers, so stale bytes from
@@ -104,18 +105,21 @@ Module USBModule
             FT_Status = FT_Purge(portHandle, FT_PURGE_RX Or FT_PURGE_TX)
             If (FT_Status <> FT_OK) Then
                 FT_Initialize = FT_Status
+                FT_Close(portHandle)
                 Exit Function
             End If
             ' Sets the USB transfer size to 1024 bytes in each direction.
             FT_Status = FT_SetUSBParameters(portHandle, 1024, 1024)
             If (FT_Status <> FT_OK) Then
                 FT_Initialize = FT_Status
+                FT_Close(portHandle)
                 Exit Function
             End If
             ' A read or write waits at most 200 ms before returning.
             FT_Status = FT_SetTimeouts(portHandle, 200, 200)
             If (FT_Status <> FT_OK) Then
                 FT_Initialize = FT_Status
+                FT_Close(portHandle)
                 Exit Function
             End If
             FT_Handle = portHandle
