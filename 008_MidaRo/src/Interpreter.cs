@@ -979,7 +979,7 @@ namespace MidaRo
                     // 10/20/42 pair in the entity must come after this code, because the arrays
                     // are only allocated here.
                     case 90: Int32 IX = Int32.Parse(D.V) + 1; PP = new PointD[IX]; BB = new Double[IX]; break;
-                    case 70: Closed = Int32.Parse(D.V) == 1; break;
+                    case 70: Closed = (Int32.Parse(D.V) & 1) == 1; break;
                     case 62: if (MultiColor) CI = int.Parse(D.V); break;
                     }
                 D = GetData();
