@@ -1083,6 +1083,9 @@ namespace MidaRo
                     F2 = F1;
             if (F1 != F2)
                 {
+                // The parameters are angles on the circle before it is squeezed into the ellipse;
+                // AddArc takes the angles of the points themselves.
+                F1 = EllipseAngle(F1, P2); F2 = EllipseAngle(F2, P2);
                 // A sweep that crosses 0° is unwrapped. F1 = 350, F2 = 10 gives 10 + 360 − 350 =
                 // 20 degrees, not −340.
                 G.AddArc(Convert.ToSingle(-P2.X), Convert.ToSingle(-P2.Y), Convert.ToSingle(2 * P2.X), Convert.ToSingle(2 * P2.Y), Convert.ToSingle(F1), Convert.ToSingle(F2 < F1 ? F2 + 360 - F1 : F2 - F1));
@@ -1096,6 +1099,15 @@ namespace MidaRo
                 if (!PolylineOnly) Objects.Add(O);
                 }
             return D;
+            }
+        /// <summary>
+        /// Converts an ellipse parameter in degrees to the angle in degrees of its point on an ellipse
+        /// with half axes R.X and R.Y, keeping the same number of whole turns.
+        /// </summary>
+        private static Double EllipseAngle(Double T, PointD R)
+            {
+            Double A = Math.Atan2(R.Y * Math.Sin(T / CR), R.X * Math.Cos(T / CR)) * CR;
+            return A + Math.Round((T - A) / 360) * 360;
             }
         private Data CIRCLE()
             {

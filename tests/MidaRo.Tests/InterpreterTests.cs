@@ -59,6 +59,18 @@ public class InterpreterTests
     }
 
     [Fact]
+    public void Open_ReadsEllipseArcsAtTheirPointsAndFlaggedPolylinesClosed()
+    {
+        // Parameter 45° lies at (7.07, 3.54) on an ellipse of half axes 10 and 5. Flag 129 is
+        // closed with linetype generation.
+        var I = Open("0 ELLIPSE 10 0 20 0 11 10 21 0 40 0.5 41 0 42 0.785398" +
+            " 0 LWPOLYLINE 90 3 70 129 10 20 20 0 10 30 20 0 10 30 20 10");
+        Near(7.07, 3.54, I.Objects[0].Points[0]);
+        Near(10, 0, I.Objects[0].Points.Last());
+        Assert.Equal("20,0 30,10 30,0 20,0", Text(I.Objects[1].Points));
+    }
+
+    [Fact]
     public void Open_ReturnsFalseForAMissingFileOrNoEntities()
     {
         var I = new Interpreter();
