@@ -12,7 +12,7 @@ Public Class SetTool
                 enable = ToolChangerForm.Tools(v).Active
             End If
         ElseIf v > 0 Then
-            enable = (v <= UBound(ToolChangerForm.Tools)) AndAlso ToolChangerForm.Tools(v).Active
+            enable = (v <= MainModule.MaxToolNumber) AndAlso ToolChangerForm.Tools(v).Active
         Else
             ' Without feedback, 0 (an empty box) means no tool and is always accepted.
             enable = True
