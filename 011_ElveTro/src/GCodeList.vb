@@ -35,7 +35,6 @@ Public Class GCodeList
             Else
                 PB.Enabled = True
                 PB.Visible = True
-                ListScroll.Enabled = APath.Count > ListRows
                 Update()
             End If
         End Set
