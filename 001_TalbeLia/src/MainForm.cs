@@ -85,6 +85,8 @@ namespace TalbeLia
 
         private void SolteZa_LocationChanged(double[] Location)
         {
+            if (SAxis == null)
+                return;
             // Percent of the incremental length covered since the jog began, capped at 100.
             // Example: length 200, moved 50, gives 25. In continuous mode the marquee style
             // ignores this value.

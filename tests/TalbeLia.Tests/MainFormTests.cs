@@ -126,6 +126,9 @@ public class MainFormTests : IClassFixture<Calibrator>
         Assert.False(C.Get<GroupBox>("CalibrationGroup").Enabled);
         // Ready and brake: outputs 1 and 3.
         Calibrator.Pump(() => JalreRio.Simulator.Controller.OutPort == (JalreRio.Driver.IOPin)5);
+        // With no axis ever chosen, a location report leaves the window as it is.
+        typeof(TalbeLia.MainForm).GetField("SAxis", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(C.Form, null);
+        C.Call("SolteZa_LocationChanged", new double[3]);
     }
 
     [Fact]
