@@ -294,16 +294,16 @@ Public Class GCodeReader
                     R = 0.5F * HL
                 Else
                     ' Example: G17, DX = 24, DY = 0, R = 13 gives HL = 24 and D = 5. For G02 that
-                    ' makes DI = 12 and DJ = 5. A negative R puts the centre on the other side of
-                    ' the chord.
+                    ' makes DI = 12 and DJ = -5, the arc of less than a half turn. A negative R puts
+                    ' the centre on the other side of the chord.
                     D = CSng(Math.Sign(R) * Math.Sqrt((R ^ 2) - (HL ^ 2) * 0.25))
                 End If
                 If CW Then
-                    DI = 0.5F * DX - D * DY / HL
-                    DJ = 0.5F * DY + D * DX / HL
-                Else
                     DI = 0.5F * DX + D * DY / HL
                     DJ = 0.5F * DY - D * DX / HL
+                Else
+                    DI = 0.5F * DX - D * DY / HL
+                    DJ = 0.5F * DY + D * DX / HL
                 End If
                 ' The axis at right angles to the plane keeps its straight-line delta, so a helix
                 ' passes through unchanged.
@@ -331,17 +331,17 @@ Public Class GCodeReader
                     D = CSng(Math.Sign(R) * Math.Sqrt((R ^ 2) - (HL ^ 2) * 0.25))
                 End If
                 If CW Then
-                    DJ = 0.5F * DY - D * DZ / HL
-                    DK = 0.5F * DZ + D * DY / HL
-                Else
                     DJ = 0.5F * DY + D * DZ / HL
                     DK = 0.5F * DZ - D * DY / HL
+                Else
+                    DJ = 0.5F * DY - D * DZ / HL
+                    DK = 0.5F * DZ + D * DY / HL
                 End If
                 DI = DX
         End Select
-        I = LastX + I
-        J = LastY + J
-        K = LastZ + K
+        I = LastX + DI
+        J = LastY + DJ
+        K = LastZ + DK
     End Sub
     ''' <summary>
     ''' Sets R to the length of the centre offset in the active plane. Example: DI = 5, DJ = 0 gives

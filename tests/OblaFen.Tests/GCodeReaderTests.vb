@@ -38,6 +38,17 @@ Public Class GCodeReaderTests
     End Sub
 
     <Fact>
+    Public Sub ReadArray_PutsTheCentreOfAnRArcOnTheSideOfItsSign()
+        Dim Centres As New List(Of String)
+        AddHandler Reader.GGroup01, Sub(Code) Centres.Add(Reader.I & "," & Reader.J & "," & Reader.K)
+        ' A positive R gives the arc of less than a half turn and a negative one the longer arc, as
+        ' the radius worked out from I/J/K is signed; the centre is the start plus the offset.
+        Reader.ReadArray({"G02 X24 R13", "G03 X48 R-13", "G19 G02 Y24 R13"})
+        Assert.Equal({"Begin", "G02 24,0,0 12,-5 R13", "G03 24,0,0 12,-5 R-13", "G19", "G02 0,24,0 0,12 R13", "End"}, Log)
+        Assert.Equal({"12,-5,0", "36,-5,0", "48,12,-5"}, Centres.ToArray)
+    End Sub
+
+    <Fact>
     Public Sub ReadArray_ReportsDwellWorkOffsetsPlanesAndWords()
         Reader.ReadArray({"G04 P500", "G55", "G55 M3 S1200 F300 T2", "G18", "G18 G17"})
         ' Work offsets are reported on every occurrence, the plane only when it changes.
