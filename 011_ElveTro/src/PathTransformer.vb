@@ -96,6 +96,7 @@ Public Class PathTransformer
     Dim X As Single, Y As Single
     Dim B As Integer, Index As Integer
 
+    StopReadingValue = False
     RaiseEvent TransformBegin()
 
     I0 = 0

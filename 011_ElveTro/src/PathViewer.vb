@@ -560,8 +560,8 @@ Public Class PathViewer
                 XYZ = B(MyXYZBlockValue - 1).Pointer
                 ThisPen = Pen(8)
             Else
-                Start = B(MyXYZBlockValue).Pointer
-                XYZ = B(LastDrawnBlock).Pointer
+                Start = B(MyXYZBlockValue - 1).Pointer
+                XYZ = B(LastDrawnBlock - 1).Pointer
                 ThisPen = Pen(0)
             End If
 

@@ -101,7 +101,9 @@ Public Class PathTests
                                            X += DX : Y += DY
                                            If Not Traverse Then Cuts.Add(New PointF(X, Y))
                                        End Sub
-            ' Flipped about its centre (20, 10): a traverse to (40, 0), then the same 40 by 20 cut round.
+            ' Flipped about its centre (20, 10): a traverse to (40, 0), then the same 40 by 20 cut round;
+            ' a stop asked for before this transform doesn't cut it short.
+            T.StopReading()
             T.Transform(P, -1, 0, 0, 1, 1)
             Assert.Equal({New PointF(0, 0), New PointF(0, 20), New PointF(40, 20), New PointF(40, 0)}, Cuts.ToArray)
             Assert.Equal(New PointF(0, 0), New PointF(X, Y))
@@ -135,6 +137,14 @@ Public Class PathTests
             ' The path is drawn in the pending pen, the traverse in violet, on black.
             Assert.InRange(CountColour(B, Color.WhiteSmoke, New Rectangle(0, 0, 300, 300)), 100, 5000)
             Assert.InRange(CountColour(B, Color.Violet, New Rectangle(0, 0, 300, 300)), 20, 1000)
+            ' Run from block 4 paints blocks 1 to 3 as finished; back to block 2, blocks 2 and 3 are
+            ' pending again and only the traverse of block 1 stays finished, under its violet. The first
+            ' Refresh takes in the new focus and drops the cache.
+            V.Refresh() : V.Cache() : B = V.BackgroundImage
+            D.XYZBlock = 4 : V.Refresh()
+            Assert.InRange(CountColour(B, Color.LimeGreen, New Rectangle(0, 0, 300, 300)), 100, 5000)
+            D.XYZBlock = 2 : V.Refresh()
+            Assert.InRange(CountColour(B, Color.LimeGreen, New Rectangle(0, 0, 300, 300)), 0, 5)
         Finally
             F.Close() : D.Terminate()
         End Try
