@@ -182,6 +182,8 @@ namespace JalreRio
                             this.myLocation[index] = axis.CPLocation + distance * axis.K;
                         }
                     }
+                    // CPF and CPB overwrote the block geometry the profile writer caches, so it reloads it.
+                    this.CPBlk = -1;
                 }
                 else
                 {
@@ -1051,8 +1053,10 @@ namespace JalreRio
         /// and the previous one, and empties the list.
         /// </summary>
         private void AverageCurve() {
-            if (Curve.Count < 2)
+            if (Curve.Count < 2) {
+                Curve.Clear();
                 return;
+            }
             float[] averages = new float[Curve.Count];
             for (int index = 1; index < Curve.Count - 1; ++index)
                 averages[index] = (Curve[index - 1].JVelocity + Curve[index].JVelocity + Curve[index + 1].JVelocity) * (1f / 3f);

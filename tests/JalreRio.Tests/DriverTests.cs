@@ -114,6 +114,29 @@ public class DriverTests
     }
 
     [Fact]
+    public void CurveJunctionsAreSmoothedWithTheirOwnRunOnly()
+    {
+        Driver D = Online("sim");
+        ToolPath P = D.MainPath;
+        P.Acceleration = P.Feed = 1e6f;
+        P.Begin();
+        // Steps of 0.2 turning by 0.4 (one curve junction, radius 0.503), a long line, then steps
+        // turning by 0.2 (a run of two, radius 1), each run ended by a corner.
+        double X = 0, Y = 0;
+        foreach (double[] Step in new[] { new[] { 0.2, 0 }, new[] { 0.2, 0.4 }, new[] { 10, 0.7 }, new[] { 0.2, 1.0 },
+                                          new[] { 0.2, 1.2 }, new[] { 0.2, 1.4 }, new[] { 10, 1.7 } })
+        {
+            X += Step[0] * Math.Cos(Step[1]);
+            Y += Step[0] * Math.Sin(Step[1]);
+            P.AddLine(new[] { X, Y, 0 }, false, "G1");
+        }
+        P.End();
+        // The lone junction is not averaged into the later run: sqrt(Acc · 0.1 / sin 0.1).
+        Assert.Equal(Math.Sqrt(1e6 * 0.1 / Math.Sin(0.1)), P.BlockArray[4].JVelocity, 0);
+        D.Close();
+    }
+
+    [Fact]
     public void OutputsAndRegistrationOnTheBoard()
     {
         var Offline = new Driver();
